@@ -8,7 +8,6 @@ Imports System.IO
 ''' </summary>
 <ClassInterfaceAttribute(ClassInterfaceType.None)> _
 <Guid("6EAC0114-F315-4CBB-8321-BCFB38A9F84D")> _
-<ComClass(Chemins.ClassId, Chemins.InterfaceId, Chemins.EventsId)> _
 Public Class Chemins
 
 #Region "COM Members"
@@ -136,7 +135,6 @@ End Class
 
 <ClassInterfaceAttribute(ClassInterfaceType.None)> _
 <Guid("BFE852CB-EC87-4B67-AD4A-213D8A25C50F")> _
-<ComClass(Settings.ClassId, Settings.InterfaceId, Settings.EventsId)> _
 Public Class Settings
 
 #Region "COM Members"
@@ -162,7 +160,6 @@ End Class
 
 <ClassInterface(ClassInterfaceType.None)> _
 <Guid("6FD6B8D1-87E8-4A1B-ABE9-20984CF41C11")> _
-<ComClass(SettingsManager.ClassId, SettingsManager.InterfaceId, SettingsManager.EventsId)> _
 Public Class SettingsManager
 
 #Region "COM GUIDs"

@@ -206,7 +206,7 @@ Public Class frmHORLODEL
                 Dim oFile As StreamWriter
 
                 oFile = New StreamWriter(Path.Combine(fbdTransfert.SelectedPath, "time.txt"), False)
-                oFile.WriteLine(date_en_temp_unix(HeureParam))
+                oFile.WriteLine(date_en_temp_unix(Globals.HeureParam))
 
                 oFile.Close()
                 MessageBox.Show("Pour affecter l'heure, laisser le bouton ""USER"" appuyé au démarrage de la carte.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -515,7 +515,7 @@ Public Class frmHORLODEL
                             tvScript.SelectedNode.ForeColor = Color.Black
                         End If
                         ' Up= takes the ValueMember of cmbSensV: "1" for up, "0" for down.
-                        tvScript.SelectedNode.Tag = ">Vertical FileName=" & Trim(TxtFichier.Text) & " " & "height=" & AjoutCaractereDebut(CInt(txtHeight.Text).ToString, "0", 4) & " " & "Speed=" & txtVitesse.Text & " " & "Up=" & cmbSensV.SelectedValue
+                        tvScript.SelectedNode.Tag = ">Vertical FileName=" & Trim(TxtFichier.Text) & " " & "height=" & Globals.AjoutCaractereDebut(CInt(txtHeight.Text).ToString, "0", 4) & " " & "Speed=" & txtVitesse.Text & " " & "Up=" & cmbSensV.SelectedValue
                         tvScript.SelectedNode.Text = "Scrolling Vertical - " & Trim(TxtFichier.Text)
                         tvScript.SelectedNode.ToolTipText = Trim(txtCheminFichier.Text)
                     Else
@@ -531,7 +531,7 @@ Public Class frmHORLODEL
                         If File.Exists(txtCheminFichier.Text) Then
                             tvScript.SelectedNode.ForeColor = Color.Black
                         End If
-                        tvScript.SelectedNode.Tag = ">Horizontal FileName=" & Trim(TxtFichier.Text) & " " & "width=" & AjoutCaractereDebut(CInt(txtWidth.Text).ToString, "0", 4) & " " & "Speed=" & txtVitesse.Text & " " & "Left=" & cmbSensH.SelectedValue
+                        tvScript.SelectedNode.Tag = ">Horizontal FileName=" & Trim(TxtFichier.Text) & " " & "width=" & Globals.AjoutCaractereDebut(CInt(txtWidth.Text).ToString, "0", 4) & " " & "Speed=" & txtVitesse.Text & " " & "Left=" & cmbSensH.SelectedValue
                         tvScript.SelectedNode.Text = "Scrolling Horizontal - " & Trim(TxtFichier.Text)
                         tvScript.SelectedNode.ToolTipText = Trim(txtCheminFichier.Text)
                     Else
@@ -712,8 +712,8 @@ Public Class frmHORLODEL
                 Dim oFile As StreamWriter
 
                 oFile = New StreamWriter(fbdTransfert.SelectedPath & "\" & "index.txt", False)
-                For i = 0 To UBound(InfoEnTete)
-                    oFile.WriteLine(InfoEnTete(i))
+                For i = 0 To UBound(Globals.InfoEnTete)
+                    oFile.WriteLine(Globals.InfoEnTete(i))
                 Next
 
                 For Each Noeud As TreeNode In tvScript.Nodes(0).Nodes

@@ -66,7 +66,7 @@ Partial Public Class frmPrincipale
         ' The L2=, L3= and L4= labels follow the previous value with no separator, so any spacing
         ' between fields has to come from the padded values. L1 has eight extra spaces before its
         ' value.
-        tagNoeud.CdeHorlodel = ">Write temps=005 L1=" & "        " & AjoutCaractereDebut("", " ", 16) & "L2=" & AjoutCaractereDebut("", " ", 16) & "L3=" & AjoutCaractereDebut("", " ", 16) & "L4=" & AjoutCaractereDebut("", " ", 16)
+        tagNoeud.CdeHorlodel = ">Write temps=005 L1=" & "        " & Globals.AjoutCaractereDebut("", " ", 16) & "L2=" & Globals.AjoutCaractereDebut("", " ", 16) & "L3=" & Globals.AjoutCaractereDebut("", " ", 16) & "L4=" & Globals.AjoutCaractereDebut("", " ", 16)
         tagNoeud.CheminDossierSD = ""
 
         noeud.Tag = tagNoeud
@@ -177,7 +177,7 @@ Partial Public Class frmPrincipale
             Dim noeud As New TreeNode("Score")
             Dim tagNoeud As Globals.TagNoeud
 
-            tagNoeud.CdeHorlodel = ">Score FileName=" & Trim(ofdFichier.SafeFileName) & " temps=005 L1=" & "        " & AjoutCaractereDebut("", " ", 16) & "L2=" & AjoutCaractereDebut("", " ", 16) & "L3=" & AjoutCaractereDebut("", " ", 16) & "L4=" & AjoutCaractereDebut("", " ", 16)
+            tagNoeud.CdeHorlodel = ">Score FileName=" & Trim(ofdFichier.SafeFileName) & " temps=005 L1=" & "        " & Globals.AjoutCaractereDebut("", " ", 16) & "L2=" & Globals.AjoutCaractereDebut("", " ", 16) & "L3=" & Globals.AjoutCaractereDebut("", " ", 16) & "L4=" & Globals.AjoutCaractereDebut("", " ", 16)
             tagNoeud.CheminDossierSD = "\Image"
 
             noeud.Tag = tagNoeud

@@ -20,7 +20,7 @@ Partial Public Class frmPrincipale
                 ' StreamWriter with a path replaces any existing time.txt in the chosen folder.
                 ' The file holds one line, the chosen time as a Unix timestamp.
                 Dim FichierParam As New StreamWriter(fbdTransfert.SelectedPath & "\time.txt")
-                FichierParam.WriteLine(date_en_temp_unix(HeureParam))
+                FichierParam.WriteLine(date_en_temp_unix(Globals.HeureParam))
                 FichierParam.Close()
                 ' The board reads this file only when the USER button is held while it starts.
                 MessageBox.Show("Pour affecter l'heure, laisser le bouton ""USER"" appuyé au démarrage de la carte.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -29,8 +29,8 @@ Partial Public Class frmPrincipale
 
                 'Sauvegarde les fichiers pour preindex et index
                 Vstrem = New StreamWriter(fbdTransfert.SelectedPath & "\preindex.txt", False)
-                For I = 0 To UBound(InfoEnTete)
-                    Vstrem.WriteLine(InfoEnTete(I))
+                For I = 0 To UBound(Globals.InfoEnTete)
+                    Vstrem.WriteLine(Globals.InfoEnTete(I))
                 Next
 
                 ' preindex.txt holds the header lines, then the command of each checked startup
@@ -43,8 +43,8 @@ Partial Public Class frmPrincipale
                 Vstrem.Close()
 
                 Vstrem = New StreamWriter(fbdTransfert.SelectedPath & "\index.txt", False)
-                For I = 0 To UBound(InfoEnTete)
-                    Vstrem.WriteLine(InfoEnTete(I))
+                For I = 0 To UBound(Globals.InfoEnTete)
+                    Vstrem.WriteLine(Globals.InfoEnTete(I))
                 Next
                 ' index.txt uses the same layout as preindex.txt, built from the main section.
                 For Each VMonkey In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
@@ -310,8 +310,8 @@ Partial Public Class frmPrincipale
         If ofdFichier.ShowDialog = DialogResult.OK Then
             ' The folder is kept with its trailing backslash and saved to the settings right away.
             DerCheminConvFichier = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
-            Settings.chemins.CheminConvFichier = DerCheminConvFichier                   'Sauvegarde positif des derniers chemins utilisés
-            sm.Save(Settings, SettingFileName)
+            Globals.Settings.chemins.CheminConvFichier = DerCheminConvFichier                   'Sauvegarde positif des derniers chemins utilisés
+            sm.Save(Globals.Settings, SettingFileName)
             For i = 0 To ofdFichier.FileNames.Length - 1
                 Image1 = System.Drawing.Image.FromFile(ofdFichier.FileNames(i))
                 ' The frame count is taken along the first frame dimension, so a still BMP, JPG or
@@ -337,8 +337,8 @@ Partial Public Class frmPrincipale
         fbdTransfert.SelectedPath = DerCheminConvFichier
         If fbdTransfert.ShowDialog() = DialogResult.OK Then
             DerCheminConvFichier = fbdTransfert.SelectedPath
-            Settings.chemins.CheminConvFichier = DerCheminConvFichier                   'Sauvegarde positif des derniers chemins utilisés
-            sm.Save(Settings, SettingFileName)
+            Globals.Settings.chemins.CheminConvFichier = DerCheminConvFichier                   'Sauvegarde positif des derniers chemins utilisés
+            sm.Save(Globals.Settings, SettingFileName)
             'Combien de bin / png
             Dim Repertoire As New System.IO.DirectoryInfo(fbdTransfert.SelectedPath)
             DerCheminConvFichier = fbdTransfert.SelectedPath

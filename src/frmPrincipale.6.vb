@@ -313,8 +313,8 @@ Partial Public Class frmPrincipale
             DerCheminConvSortie = fbdTransfert.SelectedPath
 
             ' Saves the chosen folder so the next dialog opens there.
-            Settings.chemins.CheminConvSortie = DerCheminConvSortie
-            sm.Save(Settings, SettingFileName)
+            Globals.Settings.chemins.CheminConvSortie = DerCheminConvSortie
+            sm.Save(Globals.Settings, SettingFileName)
 
             txtCheminDest.Text = fbdTransfert.SelectedPath
             DerCheminConvSortie = fbdTransfert.SelectedPath

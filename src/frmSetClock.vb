@@ -3,7 +3,7 @@ Public Class frmSetClock
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
 
         ' Hands the chosen time to the other forms through the shared HeureParam.
-        HeureParam = CDate(dtpHeure.Text)
+        Globals.HeureParam = CDate(dtpHeure.Text)
         Me.Close()
 
     End Sub
