@@ -22,7 +22,7 @@ Partial Public Class frmPrincipale
             ' Keeps the folder with its trailing backslash for the next pick, e.g.
             ' "C:\Clips\RAIN.bin" gives "C:\Clips\". It is stored before the checks below, so a
             ' rejected file still sets the next starting folder.
-            DerCheminAnim = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminAnim = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             ' The last four characters of the name are compared in lower case, so "RAIN.BIN"
             ' passes and "RAIN.bin.txt" fails.
@@ -163,7 +163,7 @@ Partial Public Class frmPrincipale
         If ofdFichier.ShowDialog() = DialogResult.OK Then
             ' Score files are picked from the same remembered folder as images, and their SD
             ' folder is "\Image" rather than a folder of their own.
-            DerCheminImage = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminImage = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             If LCase(Strings.Right(ofdFichier.SafeFileName, 4)) <> LCase(".bin") Then
                 MessageBox.Show("Ce fichier n'est pas un "".bin""", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error) ' Display message
@@ -204,7 +204,7 @@ Partial Public Class frmPrincipale
 
             ' Vertical and horizontal scrolling share DerCheminScroll, so a pick in either one
             ' sets the starting folder for both.
-            DerCheminScroll = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminScroll = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             If LCase(Strings.Right(ofdFichier.SafeFileName, 4)) <> LCase(".bin") Then
                 MessageBox.Show("Ce fichier n'est pas un "".bin""", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error) ' Display message
@@ -248,7 +248,7 @@ Partial Public Class frmPrincipale
 
         If ofdFichier.ShowDialog() = DialogResult.OK Then
 
-            DerCheminScroll = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminScroll = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             If LCase(Strings.Right(ofdFichier.SafeFileName, 4)) <> LCase(".bin") Then
                 MessageBox.Show("Ce fichier n'est pas un "".bin""", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error) ' Display message

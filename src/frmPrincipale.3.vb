@@ -213,10 +213,10 @@ Partial Public Class frmPrincipale
         If clef = "l1" Then
             Dim Pos1 As Integer = InStr(LCase(LigneCommande), clef)
             Dim Pos2 As Integer = InStr(LCase(LigneCommande), "l2")
-            ' The +3 skips the two-letter marker and one separator. Everything up to the next
-            ' marker is returned, including inner spaces and any space just before that marker.
+            ' The L1 key is skipped with its eight spaces. Everything up to the next marker is
+            ' returned, including inner spaces and any space just before that marker.
             ' This is why Write text cannot go through RecupInfos, which stops at the first space.
-            Return Mid(LigneCommande, Pos1 + 3, Pos2 - Pos1 - 3)
+            Return Mid(LigneCommande, Pos1 + Len(Globals.paramW_L1), Pos2 - Pos1 - Len(Globals.paramW_L1))
         ElseIf clef = "l2" Then
             Dim Pos1 As Integer = InStr(LCase(LigneCommande), clef)
             Dim Pos2 As Integer = InStr(LCase(LigneCommande), "l3")

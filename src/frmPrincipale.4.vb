@@ -146,9 +146,7 @@ Partial Public Class frmPrincipale
                     If System.IO.File.Exists(txtCheminFichier.Text) = True Then
                         tvScript.SelectedNode.ForeColor = Color.Black
                     End If
-                    ' The file name comes from the dialog's last pick, not from TxtFichier, unlike
-                    ' Animation, Vertical, Horizontal and Score.
-                    infoNoeud.CdeHorlodel = ">Image FileName=" & Trim(ofdFichier.SafeFileName) & " temps=" & Globals.AjoutCaractereDebut(txtTemps.Text, "0", 3)
+                    infoNoeud.CdeHorlodel = ">Image FileName=" & Trim(TxtFichier.Text) & " temps=" & Globals.AjoutCaractereDebut(txtTemps.Text, "0", 3)
                     infoNoeud.CheminDossierSD = "\Image"
                     tvScript.SelectedNode.Tag = infoNoeud
                     tvScript.SelectedNode.Text = "Image - " & Trim(TxtFichier.Text)
@@ -171,7 +169,7 @@ Partial Public Class frmPrincipale
                     If System.IO.File.Exists(txtCheminFichier.Text) = True Then
                         tvScript.SelectedNode.ForeColor = Color.Black
                     End If
-                    infoNoeud.CdeHorlodel = ">LoadFont FileName=" & Trim(ofdFichier.SafeFileName) & " "
+                    infoNoeud.CdeHorlodel = ">LoadFont FileName=" & Trim(TxtFichier.Text) & " "
                     infoNoeud.CheminDossierSD = "\"
                     tvScript.SelectedNode.Tag = infoNoeud
                     tvScript.SelectedNode.Text = "Font - " & Trim(TxtFichier.Text)
@@ -341,15 +339,16 @@ Partial Public Class frmPrincipale
 
         If tvScript.SelectedNode IsNot Nothing Then
 
-            ' Level 0 is the root, which has no Parent to insert into.
-            If tvScript.SelectedNode.Level <> 0 Then
+            ' Level 2 is a step; the root and the two sections stay where they are.
+            If tvScript.SelectedNode.Level = 2 Then
 
                 nodeOrigine = tvScript.SelectedNode
                 nodeCopie = nodeOrigine.Clone()
                 ' The copy goes in before the original is removed, so Index still counts the
                 ' original. Example: A, B, C with C selected gives A, C', B, C, then A, C', B.
-                ' Clone copies the child nodes and Tag, so the whole branch moves.
-                nodeOrigine.Parent.Nodes.Insert(nodeOrigine.Index - 1, nodeCopie)
+                ' Clone copies the child nodes and Tag, so the whole branch moves. The first step
+                ' stays first.
+                nodeOrigine.Parent.Nodes.Insert(Math.Max(nodeOrigine.Index - 1, 0), nodeCopie)
                 nodeOrigine.Remove()
                 tvScript.SelectedNode = nodeCopie
                 tvScript.Focus()
@@ -366,14 +365,14 @@ Partial Public Class frmPrincipale
 
         If tvScript.SelectedNode IsNot Nothing Then
 
-            If tvScript.SelectedNode.Level <> 0 Then
+            If tvScript.SelectedNode.Level = 2 Then
 
                 nodeOrigine = tvScript.SelectedNode
                 nodeCopie = nodeOrigine.Clone()
                 ' Inserting at Index + 2 places the copy after the next sibling; removing the
                 ' original then pulls everything up one slot. Example: A, B, C with A selected
-                ' gives A, B, A', C, then B, A', C.
-                nodeOrigine.Parent.Nodes.Insert(nodeOrigine.Index + 2, nodeCopie)
+                ' gives A, B, A', C, then B, A', C. The last step stays last.
+                nodeOrigine.Parent.Nodes.Insert(Math.Min(nodeOrigine.Index + 2, nodeOrigine.Parent.Nodes.Count), nodeCopie)
                 nodeOrigine.Remove()
                 tvScript.SelectedNode = nodeCopie
                 tvScript.Focus()
@@ -386,9 +385,12 @@ Partial Public Class frmPrincipale
     Private Sub btnSupp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSupp.Click
         If tvScript.SelectedNode IsNot Nothing Then
 
-            ' The root cannot be deleted, so the tree always keeps its base node.
-            If tvScript.SelectedNode.Level <> 0 Then
+            ' Only steps are deleted, so the tree always keeps its root and its two sections.
+            If tvScript.SelectedNode.Level = 2 Then
+                ' The tree may leave nothing selected: a neighbour, or the section, is selected.
+                Dim voisin As TreeNode = If(tvScript.SelectedNode.NextNode, If(tvScript.SelectedNode.PrevNode, tvScript.SelectedNode.Parent))
                 tvScript.SelectedNode.Remove()
+                If tvScript.SelectedNode Is Nothing Then tvScript.SelectedNode = voisin
                 AffichagePanel(tvScript.SelectedNode)
             End If
         End If
@@ -407,7 +409,7 @@ Partial Public Class frmPrincipale
         If ofdFichier.ShowDialog = DialogResult.OK Then
             ' Runs before the checks below, so the folder is remembered even when the file is
             ' refused. The trailing backslash is kept: "C:\x\a.bin" gives "C:\x\".
-            DerCheminFichier = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminFichier = Strings.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             ' Compares the last 4 characters without regard to case, so ".BIN" is accepted.
             If LCase(Strings.Right((ofdFichier.SafeFileName), 4)) <> LCase(".bin") Then

@@ -360,7 +360,7 @@ Partial Public Class frmPrincipale
 
         If ofdFichier.ShowDialog() = DialogResult.OK Then
             ' Enregistre la dernière version 
-            DerCheminImage = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminImage = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             ' The dialog filter does not stop a typed name with another extension, hence this
             ' check.
@@ -420,7 +420,7 @@ Partial Public Class frmPrincipale
 
         If ofdFichier.ShowDialog() = DialogResult.OK Then
             ' Enregistre la dernière version 
-            DerCheminFont = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminFont = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
 
             If LCase(Microsoft.VisualBasic.Right(ofdFichier.SafeFileName, 4)) <> LCase(".bin") Then
                 MessageBox.Show("Ce fichier n'est pas un "".bin""", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error)

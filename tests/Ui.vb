@@ -78,7 +78,7 @@ Friend Module Ui
 
     ''' <summary>
     ''' Clicks a control on the UI thread; each answer in turn handles the next modal dialog that
-    ''' opens meanwhile. Returns the captions of the dialogs answered.
+    ''' opens meanwhile. Returns the captions of the dialogs answered, file and folder pickers aside.
     ''' </summary>
     Friend Function Cliquer(ByVal bouton As Func(Of frmPrincipale, Object), ByVal ParamArray reponses As Action(Of Form)()) As List(Of String)
         Dim titres As New List(Of String)
@@ -90,7 +90,7 @@ Friend Module Ui
                                                Dim dialogue = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not dejaVus.Contains(f))
                                                If dialogue Is Nothing OrElse attente.Count = 0 Then Exit Sub
                                                dejaVus.Add(dialogue)
-                                               titres.Add(dialogue.Text)
+                                               If dialogue.GetType().DeclaringType IsNot GetType(CommonDialog) Then titres.Add(dialogue.Text)
                                                attente.Dequeue()(dialogue)
                                            End Sub
                 minuterie.Start()
