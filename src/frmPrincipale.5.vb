@@ -62,15 +62,15 @@ Partial Public Class frmPrincipale
                 For Each VMonkey In tvScript.Nodes(0).Nodes(0).Nodes   ' Script Start
                     If VMonkey.Checked = True Then
                         TSPGtransfert.Increment(1)
-                        ' The status text shows the part after the last backslash. With no
-                        ' backslash, InStrRev returns 0 and the whole path is shown.
-                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, "\") + 1)
+                        ' The status text shows the part after the last separator. With no
+                        ' separator, InStrRev returns 0 and the whole path is shown.
+                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
                         System.Windows.Forms.Application.DoEvents()
                         ' The file is copied only when the PC file exists and the SD folder is not
                         ' blank, and an existing copy is overwritten. The SD folder is appended as
                         ' is, so it must start with a backslash: "E:\SD" & "\Anim" & "\" & "a.bin"
                         ' gives "E:\SD\Anim\a.bin".
-                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, "\") + 1), True)
+                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 Next
@@ -78,9 +78,9 @@ Partial Public Class frmPrincipale
                 For Each VMonkey In tvScript.Nodes(0).Nodes(1).Nodes   ' Script Programme
                     If VMonkey.Checked = True Then
                         TSPGtransfert.Increment(1)
-                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, "\") + 1)
+                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
                         System.Windows.Forms.Application.DoEvents()
-                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, "\") + 1), True)
+                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 Next
@@ -127,7 +127,7 @@ Partial Public Class frmPrincipale
             SFDsaveScript.FilterIndex = 2
             SFDsaveScript.RestoreDirectory = True
             If SFDsaveScript.ShowDialog() = DialogResult.OK Then
-                DerCheminScript = fbdTransfert.SelectedPath
+                DerCheminScript = Microsoft.VisualBasic.Left(SFDsaveScript.FileName, InStrRev(SFDsaveScript.FileName, IO.Path.DirectorySeparatorChar))
                 Vstrm = New StreamWriter(SFDsaveScript.FileName, False)
                 ' Ecriture de l'entete CSV
                 Vstrm.WriteLine("//HORLODELSC V1.3")
@@ -144,9 +144,9 @@ Partial Public Class frmPrincipale
                     Vstrm.WriteLine(VMonkey.Text & ";" & VMonkey.Tag.CdeHorlodel & ";" & VMonkey.Tag.CheminDossierSD & ";" & VMonkey.ToolTipText & ";" & VMonkey.Checked)
                 Next
                 Vstrm.Close()
-                ' The name after the last backslash loses its last 4 characters (".hds") for the
+                ' The name after the last separator loses its last 4 characters (".hds") for the
                 ' root title.
-                filename = Microsoft.VisualBasic.Right(SFDsaveScript.FileName, Len(SFDsaveScript.FileName) - InStrRev(SFDsaveScript.FileName, "\"))
+                filename = Microsoft.VisualBasic.Right(SFDsaveScript.FileName, Len(SFDsaveScript.FileName) - InStrRev(SFDsaveScript.FileName, IO.Path.DirectorySeparatorChar))
                 tvScript.Nodes(0).Text = "HORLODEL - " & Microsoft.VisualBasic.Left(filename, Len(filename) - 4)
             End If
         Catch ex As Exception
@@ -164,7 +164,7 @@ Partial Public Class frmPrincipale
         ofdFichier.FilterIndex = 2
         ofdFichier.RestoreDirectory = True
         If ofdFichier.ShowDialog = DialogResult.OK Then
-            DerCheminScript = fbdTransfert.SelectedPath
+            DerCheminScript = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
             ' The extension check is case-insensitive and looks only at the last 4 characters.
             If Not LCase(Microsoft.VisualBasic.Right(ofdFichier.SafeFileName, 4)) = LCase(".hds") Then
                 MessageBox.Show("Ce fichier n'est pas un script pour l'HORLODEL""", "HORLODEL - Erreur script", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -216,7 +216,7 @@ Partial Public Class frmPrincipale
                 VTagNoeud.CheminDossierSD = CheminDossierSD
                 NNode.Tag = VTagNoeud
                 NNode.ToolTipText = CheminDossierPC
-                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHorlodel), LCase(">anim")) Or InStr(LCase(CdeHorlodel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
                 ' The text converts to Boolean, so "True" or "False" as written by the save is
                 ' expected. Other text throws.
                 NNode.Checked = Coch
@@ -246,7 +246,7 @@ Partial Public Class frmPrincipale
                 VTagNoeud.CheminDossierSD = CheminDossierSD
                 NNode.Tag = VTagNoeud
                 NNode.ToolTipText = CheminDossierPC
-                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHorlodel), LCase(">anim")) Or InStr(LCase(CdeHorlodel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
                 NNode.Checked = Coch
                 tvScript.Nodes(0).Nodes(1).Nodes.Add(NNode)     '1 = "Sc Principal"
                 NNode = Nothing
@@ -264,11 +264,12 @@ Partial Public Class frmPrincipale
     Public Sub ActiverBoutonExport()
         Dim MonKeyTV As TreeNode
         Dim AuMoinsUnFC As Boolean = False
-        For Each MonKeyTV In tvScript.Nodes(0).Nodes
-            If MonKeyTV.ForeColor = Drawing.Color.Red And MonKeyTV.Checked Then AuMoinsUnFC = True
+        For Each Section As TreeNode In tvScript.Nodes(0).Nodes
+            For Each MonKeyTV In Section.Nodes
+                If MonKeyTV.ForeColor = Drawing.Color.Red And MonKeyTV.Checked Then AuMoinsUnFC = True
+            Next
         Next
-        ' Export is disabled when any checked node drawn in red is found among the direct children
-        ' of the root.
+        ' Export is disabled when any checked step drawn in red is found in either section.
         BtnTransfert.Enabled = Not AuMoinsUnFC
 
     End Sub

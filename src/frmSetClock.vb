@@ -10,6 +10,6 @@ Public Class frmSetClock
 
 
     Private Sub frmSetClock_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        dtpHeure.Text = Now
+        dtpHeure.Value = Now
     End Sub
 End Class

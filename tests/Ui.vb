@@ -65,6 +65,7 @@ Friend Module Ui
     ''' </summary>
     Friend Function Demarrer() As frmPrincipale
         Return Sur(Function()
+                       Environment.CurrentDirectory = Depart
                        Dim ouverte = Application.OpenForms.OfType(Of frmPrincipale)().FirstOrDefault()
                        If ouverte IsNot Nothing Then ouverte.Close()
                        Dim app As New HORLODELSC.My.MyApplication()
@@ -121,13 +122,13 @@ Friend Module Ui
     ''' <summary>Answers Mono's file dialog: types the full path and presses Open or Save.</summary>
     Friend Function Fichier(ByVal chemin As String) As Action(Of Form)
         Return Sub(dialogue)
-                   Controles(dialogue).OfType(Of ComboBox)().First(Function(c) c.Text = "" AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = chemin
+                   Controles(dialogue).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = chemin
                    Controles(dialogue).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save" OrElse b.Text = "Ouvrir" OrElse b.Text = "Enregistrer").PerformClick()
                End Sub
     End Function
 
     ''' <summary>Answers a folder dialog, which opens on the folder the program preset: OK.</summary>
-    Friend ReadOnly Dossier As Action(Of Form) = Sub(dialogue) Controles(dialogue).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+    Friend ReadOnly DossierOk As Action(Of Form) = Sub(dialogue) Controles(dialogue).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
 
     ''' <summary>Answers a message box or a one-button dialog: OK.</summary>
     Friend ReadOnly Ok As Action(Of Form) = Sub(dialogue)
