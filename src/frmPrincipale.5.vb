@@ -310,7 +310,7 @@ Partial Public Class frmPrincipale
         ofdFichier.RestoreDirectory = True
         If ofdFichier.ShowDialog = DialogResult.OK Then
             ' The folder is kept with its trailing backslash and saved to the settings right away.
-            DerCheminConvFichier = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, "\"))
+            DerCheminConvFichier = Microsoft.VisualBasic.Left(ofdFichier.FileName, InStrRev(ofdFichier.FileName, IO.Path.DirectorySeparatorChar))
             Globals.Settings.chemins.CheminConvFichier = DerCheminConvFichier                   'Sauvegarde positif des derniers chemins utilisés
             sm.Save(Globals.Settings, SettingFileName)
             For i = 0 To ofdFichier.FileNames.Length - 1
@@ -322,11 +322,11 @@ Partial Public Class frmPrincipale
                 Lines = New ListViewItem
                 ' The columns are name, full path, frame count, an empty column, and the extension
                 ' as its last 3 characters.
-                Lines.Text = Microsoft.VisualBasic.Right(ofdFichier.FileNames(i), Len(ofdFichier.FileNames(i)) - InStrRev(ofdFichier.FileNames(i), "\"))
+                Lines.Text = Microsoft.VisualBasic.Right(ofdFichier.FileNames(i), Len(ofdFichier.FileNames(i)) - InStrRev(ofdFichier.FileNames(i), IO.Path.DirectorySeparatorChar))
                 Lines.SubItems.Add(ofdFichier.FileNames(i))
                 Lines.SubItems.Add(fc)
                 Lines.SubItems.Add("")
-                Lines.SubItems.Add(Microsoft.VisualBasic.Right(ofdFichier.FileName, 3))
+                Lines.SubItems.Add(Microsoft.VisualBasic.Right(ofdFichier.FileNames(i), 3))
                 lvConverter.Items.Add(Lines)
             Next
         End If
@@ -359,7 +359,7 @@ Partial Public Class frmPrincipale
                 BinouPng = "png"
             End If
             Lines = New ListViewItem
-            Lines.Text = Microsoft.VisualBasic.Right(fbdTransfert.SelectedPath, Len(fbdTransfert.SelectedPath) - InStrRev(fbdTransfert.SelectedPath, "\"))
+            Lines.Text = Microsoft.VisualBasic.Right(fbdTransfert.SelectedPath, Len(fbdTransfert.SelectedPath) - InStrRev(fbdTransfert.SelectedPath, IO.Path.DirectorySeparatorChar))
             Lines.SubItems.Add(fbdTransfert.SelectedPath)
             Lines.SubItems.Add(Compte)
             Lines.SubItems.Add("")

@@ -62,14 +62,14 @@ Partial Public Class frmPrincipale
                     NbrFrames = imageObj.GetFrameCount(dimension)
 
                     ' récupére l'extension
-                    format = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), "\")), 3)
+                    format = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), IO.Path.DirectorySeparatorChar)), 3)
                 End If
 
 
                 ' Column layout read by the conversion: 0 name, 1 full path, 2 frame count, 3
                 ' status, 4 format.
                 ITemp = New ListViewItem
-                ITemp.Text = Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), "\"))
+                ITemp.Text = Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), IO.Path.DirectorySeparatorChar))
                 ITemp.SubItems.Add(SFichiers(i))
                 ITemp.SubItems.Add(NbrFrames)
                 ITemp.SubItems.Add("")
@@ -126,7 +126,7 @@ Partial Public Class frmPrincipale
                         ' current directory), and those png files are converted next.
                         If CInt(lvConverter.Items.Item(i).SubItems.Item(2).Text) > 1 Then  '******* le nombre de frames est > 1 -> ANIMATION
                             lvConverter.Items.Item(i).SubItems.Item(3).Text = "Décomposition du gif"
-                            AppelProgExt(""""c & Tempo & "\Tools\i_view32.exe " & """"c, _
+                            AppelProgExt(Tempo & "\Tools\i_view32.exe", _
                              """" & lvConverter.Items.Item(i).SubItems.Item(1).Text & """" & " /extract=(""" & Environment.CurrentDirectory & """,png) /cmdexit")
 
                             Test = "png"
@@ -176,7 +176,7 @@ Partial Public Class frmPrincipale
                             ' For each frame the converter is expected to leave
                             ' "<name>_RGB332\<name>.raw" and ".rawh". The two copies below depend
                             ' on that layout.
-                            AppelProgExt(""""c & Tempo & "\Tools\img_cvt.exe" & """"c, " -i " & """" & foundFile.FullName & """" & " -f 4")
+                            AppelProgExt(Tempo & "\Tools\img_cvt.exe", " -i " & """" & foundFile.FullName & """" & " -f 4")
 
                             ' Drops the four-character extension: "frame001.png" gives "frame001".
                             Dim MonNomBMP As String = Microsoft.VisualBasic.Left(foundFile.Name, Microsoft.VisualBasic.Len(foundFile.Name) - 4)
@@ -192,10 +192,9 @@ Partial Public Class frmPrincipale
                             Directory.Delete(Environment.CurrentDirectory + "\" + MonNomBMP + "_RGB332", True)
                         Next
 
-                        ' On Windows a three-letter extension pattern also matches longer
-                        ' extensions that begin with it, so "*.raw" returns the .rawh files too.
-                        ' The loop below relies on that to fill both outputs.
-                        Dim LstRAWs As Object = IO.Directory.GetFiles(Environment.CurrentDirectory, "*.raw")
+                        ' "*.raw*" returns the .raw and the .rawh files together; the loop below
+                        ' relies on that to fill both outputs.
+                        Dim LstRAWs As Object = IO.Directory.GetFiles(Environment.CurrentDirectory, "*.raw*")
                         ' Sorting by name fixes the frame order in the .bin, so frame names must
                         ' sort correctly as text: "f10.raw" comes before "f2.raw" unless the
                         ' numbers are zero-padded.

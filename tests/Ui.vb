@@ -10,7 +10,7 @@ Imports System.Threading
 Friend Module Ui
 
     ''' <summary>The folder the program starts in: it holds Tools and HDELSCconf.xml.</summary>
-    Friend ReadOnly Depart As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+    Friend ReadOnly Depart As String = Path.GetDirectoryName(GetType(Demarrage).Assembly.Location)
     Private contexte As SynchronizationContext
     Private echappee As Exception
 
@@ -89,10 +89,11 @@ Friend Module Ui
                 Dim minuterie As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler minuterie.Tick, Sub()
                                                Dim dialogue = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not dejaVus.Contains(f))
-                                               If dialogue Is Nothing OrElse attente.Count = 0 Then Exit Sub
+                                               If dialogue Is Nothing Then Exit Sub
                                                dejaVus.Add(dialogue)
                                                If dialogue.GetType().DeclaringType IsNot GetType(CommonDialog) Then titres.Add(dialogue.Text)
-                                               attente.Dequeue()(dialogue)
+                                               ' A dialog no answer was given for is dismissed, and its caption tells the test.
+                                               If attente.Count = 0 Then Ok(dialogue) Else attente.Dequeue()(dialogue)
                                            End Sub
                 minuterie.Start()
                 Try
