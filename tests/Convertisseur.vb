@@ -4,7 +4,7 @@ Imports System.Reflection
 ''' <summary>The converter tab: its list of images and folders, and the conversion to .bin.</summary>
 Public Class Convertisseur
 
-    Private ReadOnly dossier As String = Path.Combine(Path.GetTempPath(), "hdelsc-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly dossier As String = NouveauDossier()
     Private ReadOnly sortie As String = Path.Combine(dossier, "sortie")
     Private Shared ReadOnly Gif As String = Path.Combine(Depart, "data", "anim.gif")
 

@@ -1,7 +1,7 @@
 ''' <summary>Export to the SD card, set clock, script files and the remembered folders.</summary>
 Public Class Export
 
-    Private ReadOnly dossier As String = Path.Combine(Path.GetTempPath(), "hdelsc-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly dossier As String = NouveauDossier()
     Private ReadOnly sortie As String = Path.Combine(dossier, "sd")
     Private Const Principal As Integer = 1, Demarrage As Integer = 0
 
@@ -11,9 +11,7 @@ Public Class Export
     End Sub
 
     Private Function Creer(ByVal nom As String) As String
-        Dim chemin = Path.Combine(dossier, nom)
-        File.WriteAllText(chemin, nom)
-        Return chemin
+        Return Ui.Creer(dossier, nom)
     End Function
 
     Private Shared Sub Choisir(ByVal section As Integer)

@@ -1,18 +1,15 @@
 ''' <summary>The script editor: adding, showing, editing, moving and deleting steps.</summary>
 Public Class Scripteur
 
-    Private ReadOnly dossier As String = Path.Combine(Path.GetTempPath(), "hdelsc-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly dossier As String = NouveauDossier()
     Private Const Principal As Integer = 1, Demarrage As Integer = 0
 
     Public Sub New()
-        Directory.CreateDirectory(dossier)
         Demarrer()
     End Sub
 
     Private Function Creer(ByVal nom As String) As String
-        Dim chemin = Path.Combine(dossier, nom)
-        File.WriteAllBytes(chemin, {1, 2, 3})
-        Return chemin
+        Return Ui.Creer(dossier, nom)
     End Function
 
     Friend Shared Function Etapes(ByVal section As Integer) As List(Of TreeNode)

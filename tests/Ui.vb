@@ -110,6 +110,20 @@ Friend Module Ui
         Return titres
     End Function
 
+    ''' <summary>A new empty folder in the temporary folder.</summary>
+    Friend Function NouveauDossier() As String
+        Dim chemin = Path.Combine(Path.GetTempPath(), "hdelsc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(chemin)
+        Return chemin
+    End Function
+
+    ''' <summary>A file of the folder whose content is its own name.</summary>
+    Friend Function Creer(ByVal dossier As String, ByVal nom As String) As String
+        Dim chemin = Path.Combine(dossier, nom)
+        File.WriteAllText(chemin, nom)
+        Return chemin
+    End Function
+
     ''' <summary>Clicks a node of the tree as the mouse does.</summary>
     Friend Sub ClicNoeud(ByVal noeud As TreeNode)
         Sur(Sub() GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(noeud.TreeView, {New TreeNodeMouseClickEventArgs(noeud, MouseButtons.Left, 1, 0, 0)}))
