@@ -95,6 +95,7 @@ Partial Public Class frmPrincipale
         ' risky step it holds a numbered step text so the error box shows where the failure
         ' happened.
         Dim Test As String
+        Dim Tempo As Object = Environment.CurrentDirectory
 
 
         Try
@@ -111,10 +112,9 @@ Partial Public Class frmPrincipale
 
             ' Temp is wiped, recreated and made the current directory, so from here every
             ' Environment.CurrentDirectory means Tools\Temp. Tempo keeps the starting folder to
-            ' find the converters and to be restored at the end.
+            ' find the converters and to be restored at the end, or in the Catch after an error.
             If Directory.Exists(Environment.CurrentDirectory + "\Tools\Temp") Then Directory.Delete(Environment.CurrentDirectory + "\Tools\Temp", True)
             Directory.CreateDirectory(Environment.CurrentDirectory + "\Tools\Temp")
-            Dim Tempo As Object = Environment.CurrentDirectory
             Directory.SetCurrentDirectory(Environment.CurrentDirectory + "\Tools\Temp")
 
             For i = 0 To lvConverter.Items.Count - 1 'Boucle sur chaque ligne de la listview
@@ -294,6 +294,7 @@ Partial Public Class frmPrincipale
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
+            Directory.SetCurrentDirectory(Tempo)
 
             ' The last Test value is appended so the message shows the last step reached.
             MessageBox.Show(ex.Message + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + ex.ToString() + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Test, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.Error)

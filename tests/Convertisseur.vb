@@ -121,4 +121,18 @@ Public Class Convertisseur
             End Sub)
     End Sub
 
+    <Fact>
+    Sub Convertir_repart_apres_une_erreur()
+        Deposer(Gif)
+        Sur(Sub() Principale().txtCheminDest.Text = sortie)
+        Directory.Delete(sortie)
+        Assert.Equal({"Erreur"}, Cliquer(Function(f) f.BtnConvertir, Ok))
+
+        ' The folder is back: the next Convertir works as after a restart.
+        Directory.CreateDirectory(sortie)
+        Assert.Empty(Cliquer(Function(f) f.BtnConvertir))
+        Assert.True(File.Exists(Path.Combine(sortie, "anim.bin")))
+        Assert.Equal(Color.Green, Sur(Function() Principale().lvConverter.Items(0).ForeColor))
+    End Sub
+
 End Class
