@@ -128,19 +128,19 @@ Public Class frmHORLODEL
                 MessageBox.Show("Le nom du fichier excède 8 caractéres", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
+
+            fqns = New System.Windows.Forms.TreeNode("Scrolling Vertical")
+            ' The defaults are height 0128, speed 18 and scrolling up.
+            fqns.Tag = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=18 Up=1"
+            fqns.ToolTipText = ofdFichier.FileName
+            fqns.Text = "Scrolling Vertical - " & Trim(ofdFichier.SafeFileName)
+            fqns.Checked = True
+            Me.tvScript.Nodes(0).Nodes.Add(fqns)
+            AffichagePanel(tvScript.Nodes(0).LastNode)
+            tvScript.SelectedNode = tvScript.Nodes(0).LastNode
+
+            tvScript.ExpandAll()
         End If
-
-        fqns = New System.Windows.Forms.TreeNode("Scrolling Vertical")
-        ' The defaults are height 0128, speed 18 and scrolling up.
-        fqns.Tag = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=18 Up=1"
-        fqns.ToolTipText = ofdFichier.FileName
-        fqns.Text = "Scrolling Vertical - " & Trim(ofdFichier.SafeFileName)
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
-        AffichagePanel(tvScript.Nodes(0).LastNode)
-        tvScript.SelectedNode = tvScript.Nodes(0).LastNode
-
-        tvScript.ExpandAll()
 
     End Sub
     Private Sub BtnScrollH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnScrollH.Click
@@ -163,19 +163,19 @@ Public Class frmHORLODEL
                 MessageBox.Show("Le nom du fichier excède 8 caractéres", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
+
+            fqns = New System.Windows.Forms.TreeNode("Scrolling Horizontal")
+            ' The defaults are width 0128, speed 18 and scrolling left.
+            fqns.Tag = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=18 Left=1"
+            fqns.ToolTipText = ofdFichier.FileName
+            fqns.Text = "Scrolling Horizontal - " & Trim(ofdFichier.SafeFileName)
+            fqns.Checked = True
+            Me.tvScript.Nodes(0).Nodes.Add(fqns)
+            AffichagePanel(tvScript.Nodes(0).LastNode)
+            tvScript.SelectedNode = tvScript.Nodes(0).LastNode
+
+            tvScript.ExpandAll()
         End If
-
-        fqns = New System.Windows.Forms.TreeNode("Scrolling Horizontal")
-        ' The defaults are width 0128, speed 18 and scrolling left.
-        fqns.Tag = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=18 Left=1"
-        fqns.ToolTipText = ofdFichier.FileName
-        fqns.Text = "Scrolling Horizontal - " & Trim(ofdFichier.SafeFileName)
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
-        AffichagePanel(tvScript.Nodes(0).LastNode)
-        tvScript.SelectedNode = tvScript.Nodes(0).LastNode
-
-        tvScript.ExpandAll()
 
     End Sub
 
@@ -294,7 +294,7 @@ Public Class frmHORLODEL
                 Me.txtTexte3.Text = RecupInfosWrite("L3", Noeud.Tag)
                 Me.txtTexte4.Text = RecupInfosWrite("L4", Noeud.Tag)
 
-            Case "clock", "temperature", "battery"
+            Case "clock", "temperature", "backup"
                 Me.LblTemps.Visible = True
                 Me.TxtTemps.Visible = True
                 Me.TxtTemps.Text = RecupInfos("temps", Noeud.Tag)
@@ -503,7 +503,7 @@ Public Class frmHORLODEL
                 tvScript.SelectedNode.Tag = ">Clock temps=" & Me.TxtTemps.Text
             Case "temperature"
                 tvScript.SelectedNode.Tag = ">Temperature temps=" & Me.TxtTemps.Text
-            Case "battery"
+            Case "backup"
                 tvScript.SelectedNode.Tag = ">Backup temps=" & Me.TxtTemps.Text
             Case "vertical"
                 If Trim(txtCheminFichier.Text) <> "" Then
@@ -664,6 +664,7 @@ Public Class frmHORLODEL
             If tvScript.SelectedNode.Level <> 0 Then
                 tvScript.SelectedNode.Remove()
                 AffichagePanel(tvScript.SelectedNode)
+                ActiverBoutonExport()
             End If
         End If
 
@@ -735,10 +736,10 @@ Public Class frmHORLODEL
                         Me.TSPGtransfert.Increment(1)
                         Me.TSSLtransfert.Text = "Transfert : " & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, "\") + 1)
                         Application.DoEvents()
-                        ' Animation and vertical-scroll files are copied when their source path
+                        ' Animation and scrolling files are copied when their source path
                         ' (ToolTipText) exists, under their bare file name, replacing any existing
                         ' copy.
-                        If File.Exists(Noeud.ToolTipText) And (InStr(LCase(Noeud.Tag), LCase(">anim")) Or InStr(LCase(Noeud.Tag), LCase(">vert"))) Then
+                        If File.Exists(Noeud.ToolTipText) And (InStr(LCase(Noeud.Tag), LCase(">anim")) Or InStr(LCase(Noeud.Tag), LCase(">vert")) Or InStr(LCase(Noeud.Tag), LCase(">hori"))) Then
                             FileIO.FileSystem.CopyFile(Noeud.ToolTipText, fbdTransfert.SelectedPath & "\" & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, "\") + 1), True)
                         End If
                         Application.DoEvents()
@@ -763,8 +764,8 @@ Public Class frmHORLODEL
 
     ''' <summary>
     ''' Each step is stored as one line, "Text;Tag;ToolTipText;Checked", with Checked written as
-    ''' True or False. The loader splits on the first three semicolons, so a ";" in a label, tag or
-    ''' path shifts the fields on reload.
+    ''' True or False. The loader finds the tag by its ">" and the last two fields from the end, so
+    ''' only the label and the tag may hold a ";".
     ''' </summary>
     Private Sub TSMISaveProjet_Click(sender As System.Object, e As System.EventArgs) Handles TSMISaveScript.Click
         Try
@@ -846,10 +847,12 @@ Public Class frmHORLODEL
 
             Ligne = oFile.ReadLine
             Do While Not IsNothing(Ligne)
-                VarSeparator1 = InStr(Ligne, ";")
+                ' The tag starts with ">" and the last two fields are found from the end, so a
+                ' ";" typed in a text stays in its step.
+                VarSeparator1 = InStr(Ligne, ";>")
                 VarTreeText = Microsoft.VisualBasic.Left(Ligne, VarSeparator1 - 1)
 
-                VarSeparator2 = InStr(VarSeparator1 + 1, Ligne, ";")
+                VarSeparator2 = InStrRev(Ligne, ";", InStrRev(Ligne, ";") - 1)
                 VarScript = Mid(Ligne, VarSeparator1 + 1, VarSeparator2 - VarSeparator1 - 1)
 
                 VarSeparator1 = InStr(VarSeparator2 + 1, Ligne, ";")
@@ -980,6 +983,7 @@ Public Class frmHORLODEL
                 imgImage = Image.FromFile(ofdFichier.FileNames(i))
                 imgDimension = New FrameDimension(imgImage.FrameDimensionsList(0))
                 nb = imgImage.GetFrameCount(imgDimension)
+                imgImage.Dispose()
 
                 Dim itm As New ListViewItem
 
@@ -989,7 +993,7 @@ Public Class frmHORLODEL
                 itm.SubItems.Add(ofdFichier.FileNames(i)) 'stra(1)
                 itm.SubItems.Add(nb) 'stra(2)
                 itm.SubItems.Add("") ' stra(3)
-                itm.SubItems.Add(Microsoft.VisualBasic.Right(ofdFichier.FileName, 3)) ' stra(4)
+                itm.SubItems.Add(Microsoft.VisualBasic.Right(ofdFichier.FileNames(i), 3)) ' stra(4)
 
                 Me.lvConverter.Items.Add(itm)
             Next
@@ -1075,6 +1079,7 @@ Public Class frmHORLODEL
                     imgImage = Image.FromFile(filesArray(i))
                     imgDimension = New FrameDimension(imgImage.FrameDimensionsList(0))
                     nb = imgImage.GetFrameCount(imgDimension)
+                    imgImage.Dispose()
                     Type = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(filesArray(i), Len(filesArray(i)) - InStrRev(filesArray(i), "\")), 3)
                 End If
 
@@ -1148,9 +1153,9 @@ Public Class frmHORLODEL
             ' Convertir again only processes newly added rows.
             If lvConverter.Items(i).ForeColor <> Color.Green Then
 
-                ' A plain file has exactly the Archive attribute here. Anything else is treated as
-                ' a folder and copied whole.
-                If System.IO.File.GetAttributes(lvConverter.Items(i).SubItems(1).Text) = System.IO.FileAttributes.Archive Then
+                ' A file is converted on its own, whatever its other attributes, and a folder is
+                ' copied whole.
+                If IsFichier(New FileInfo(lvConverter.Items(i).SubItems(1).Text)) Then
 
                     'Si Nbr d'image pour le gif est différent de 1
                     If CInt(lvConverter.Items(i).SubItems(2).Text) > 1 Then
@@ -1182,9 +1187,11 @@ Public Class frmHORLODEL
                 'On recupere le nom du fichier
                 j = InStrRev(Di_results(0).ToString, "_")
                 ' The output name is the first file name GetFiles returns, taken between its last
-                ' backslash and its last underscore. That name must contain an underscore. For
-                ' example, Temp\clock_001.png gives clock, and the result is written as clock.bin.
+                ' backslash and its last underscore, or its extension when the name has no
+                ' underscore. For example, Temp\clock_001.png gives clock, and the result is
+                ' written as clock.bin; Temp\logo.png gives logo.
                 nbfichtot = InStrRev(Di_results(0).ToString, "\")
+                If j < nbfichtot Then j = InStrRev(Di_results(0).ToString, ".")
                 Nom_fichier = Mid(Di_results(0).ToString, nbfichtot + 1, j - nbfichtot - 1)
 
                 If Type <> "bin" Then
