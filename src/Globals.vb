@@ -379,7 +379,9 @@ Module Globals
             Mheure = Trim(Str(Heure))
         End If
         ' Returns minutes and seconds of the remainder, each as two digits: 125 gives "02:05".
+        ' From one hour on, the hours come first: 7322 gives "02:02:02".
         SecondeEnHeure = Mminute + ":" + Mles_Seconde
+        If Heure > 0 Then SecondeEnHeure = Mheure + ":" + SecondeEnHeure
     End Function
 
 End Module

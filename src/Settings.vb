@@ -199,11 +199,14 @@ Public Class SettingsManager
 
         ' Elements absent from the file keep the values set by the constructors, so each path
         ' falls back to "C:\".
-        Dim loadedSettings As Settings = _
-            CType(deserializer.Deserialize(fileStream), Settings)
-        fileStream.Close()
-
-        Return loadedSettings
+        ' The file is closed even when it cannot be read, so it can be written again.
+        Try
+            Dim loadedSettings As Settings = _
+                CType(deserializer.Deserialize(fileStream), Settings)
+            Return loadedSettings
+        Finally
+            fileStream.Close()
+        End Try
     End Function
 
     Public Function GetSpecialFolder(ByVal folderID As String) As String

@@ -215,22 +215,21 @@ Partial Public Class frmPrincipale
                 Exit Sub
             End If
 
+            Dim noeud As New TreeNode("Scrolling Vertical")
+            Dim tagNoeud As Globals.TagNoeud
+
+
+            ' Uses the same default speed as animations, with height=0128 and Up=1. The horizontal
+            ' step uses width=0128 and Left=1.
+            tagNoeud.CdeHorlodel = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=8 Up=1"
+            tagNoeud.CheminDossierSD = "\Scroll"
+
+            noeud.Tag = tagNoeud
+            noeud.ToolTipText = ofdFichier.FileName
+            noeud.Text = "Scrolling Vertical" & " - " & Trim(ofdFichier.SafeFileName)
+
+            AjouterNoeud(noeud)
         End If
-
-        Dim noeud As New TreeNode("Scrolling Vertical")
-        Dim tagNoeud As Globals.TagNoeud
-
-
-        ' Uses the same default speed as animations, with height=0128 and Up=1. The horizontal
-        ' step uses width=0128 and Left=1.
-        tagNoeud.CdeHorlodel = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=8 Up=1"
-        tagNoeud.CheminDossierSD = "\Scroll"
-
-        noeud.Tag = tagNoeud
-        noeud.ToolTipText = ofdFichier.FileName
-        noeud.Text = "Scrolling Vertical" & " - " & Trim(ofdFichier.SafeFileName)
-
-        AjouterNoeud(noeud)
 
     End Sub
 
@@ -258,22 +257,22 @@ Partial Public Class frmPrincipale
                 MessageBox.Show("Le nom du fichier excède 8 caractéres", "HORLODEL - Erreur fichier", MessageBoxButtons.OK, MessageBoxIcon.Error) ' Display message
                 Exit Sub
             End If
+
+            Dim noeud As New TreeNode("Scrolling Horizontal")
+            Dim tagNoeud As Globals.TagNoeud
+
+
+            ' The same pattern as the vertical step, with width=0128 and Left=1.
+            tagNoeud.CdeHorlodel = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=8 Left=1"
+            tagNoeud.CheminDossierSD = "\Scroll"
+
+            noeud.Tag = tagNoeud
+
+            noeud.ToolTipText = ofdFichier.FileName
+            noeud.Text = "Scrolling Horizontal" & " - " & Trim(ofdFichier.SafeFileName)
+
+            AjouterNoeud(noeud)
         End If
-
-        Dim noeud As New TreeNode("Scrolling Horizontal")
-        Dim tagNoeud As Globals.TagNoeud
-
-
-        ' The same pattern as the vertical step, with width=0128 and Left=1.
-        tagNoeud.CdeHorlodel = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=8 Left=1"
-        tagNoeud.CheminDossierSD = "\Scroll"
-
-        noeud.Tag = tagNoeud
-
-        noeud.ToolTipText = ofdFichier.FileName
-        noeud.Text = "Scrolling Horizontal" & " - " & Trim(ofdFichier.SafeFileName)
-
-        AjouterNoeud(noeud)
 
     End Sub
 

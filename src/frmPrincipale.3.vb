@@ -188,6 +188,8 @@ Partial Public Class frmPrincipale
         ' Both strings are lowercased, so keys match in any case, but the value is cut from the
         ' original string and keeps its case. The first occurrence after the command wins.
         Dim PosClef As Integer = InStr(termCmd, LCase(LigneCommande), LCase(clef))
+        ' A key missing from the line gives an empty value.
+        If PosClef = 0 Then Return ""
         'Cherche la position du premier espace après la clef
         Dim debValeur As Integer = InStr(PosClef, LigneCommande, " ")
         'Récupère la valeur de la clef
@@ -198,7 +200,8 @@ Partial Public Class frmPrincipale
             ' value is "30".
             Return Mid(LigneCommande, Len(clef) + 1 + PosClef, (debValeur - (Len(clef) + 1 + PosClef)))
         Else
-            Return Mid(LigneCommande, Len(clef) + 1 + PosClef, (Len(clef) + 1 + PosClef))
+            ' The last value runs to the end of the line.
+            Return Mid(LigneCommande, Len(clef) + 1 + PosClef)
         End If
     End Function
 

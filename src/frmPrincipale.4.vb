@@ -392,6 +392,8 @@ Partial Public Class frmPrincipale
                 tvScript.SelectedNode.Remove()
                 If tvScript.SelectedNode Is Nothing Then tvScript.SelectedNode = voisin
                 AffichagePanel(tvScript.SelectedNode)
+                ' A deleted red step may have been the one holding Export back.
+                ActiverBoutonExport()
             End If
         End If
 

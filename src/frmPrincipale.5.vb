@@ -135,7 +135,8 @@ Partial Public Class frmPrincipale
                 'sauvegarde des noeuds "start"
                 For Each VMonkey In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
                     ' Each record is text;command;SD folder;PC path;checked (True/False). The
-                    ' opener splits on ";", so no field may contain one.
+                    ' opener finds the command by its ">" and the last three fields from the end,
+                    ' so only the text and the command may contain a ";".
                     Vstrm.WriteLine(VMonkey.Text & ";" & VMonkey.Tag.CdeHorlodel & ";" & VMonkey.Tag.CheminDossierSD & ";" & VMonkey.ToolTipText & ";" & VMonkey.Checked)
                 Next
                 'sauvegarde des noeuds "Programme"
@@ -172,93 +173,101 @@ Partial Public Class frmPrincipale
             End If
             ' Ouvre le StreamReader
             Dim sr As New StreamReader(ofdFichier.FileName)
-            ' The base section nodes must exist before records are added under Nodes(0).Nodes(0)
-            ' and Nodes(0).Nodes(1).
-            CreaNoeudsBase(" - " & Microsoft.VisualBasic.Left(ofdFichier.SafeFileName, Len(ofdFichier.SafeFileName) - 4))
-            ' C'est parti
-            Dim str As String
-            Dim pos As Integer
-            Dim pos1 As Integer
-            Dim Desc As String
-            Dim CdeHordel As String
-            Dim CdeHorlodel As String
-            Dim CheminDossierSD As String
-            Dim CheminDossierPC As String
-            Dim Coch As String
-            Dim NNode As TreeNode
-            Dim VTagNoeud As New TagNoeud
+            Try
+                ' The base section nodes must exist before records are added under Nodes(0).Nodes(0)
+                ' and Nodes(0).Nodes(1).
+                CreaNoeudsBase(" - " & Microsoft.VisualBasic.Left(ofdFichier.SafeFileName, Len(ofdFichier.SafeFileName) - 4))
+                ' C'est parti
+                Dim str As String
+                Dim pos As Integer
+                Dim pos1 As Integer
+                Dim Desc As String
+                Dim CdeHordel As String
+                Dim CdeHorlodel As String
+                Dim CheminDossierSD As String
+                Dim CheminDossierPC As String
+                Dim Coch As String
+                Dim NNode As TreeNode
+                Dim VTagNoeud As New TagNoeud
 
-            ' This read and the next skip the two header lines, and the third read gets the first
-            ' record.
-            str = sr.ReadLine   'deux premieres lignes: commentaire + version
+                ' This read and the next skip the two header lines, and the third read gets the first
+                ' record.
+                str = sr.ReadLine   'deux premieres lignes: commentaire + version
 
-            str = sr.ReadLine   'Ligne de cartouche
-            str = sr.ReadLine   'premiere ligne de fichier
+                str = sr.ReadLine   'Ligne de cartouche
+                str = sr.ReadLine   'premiere ligne de fichier
 
-            ' Startup records run until the exact "//principal" line.
-            While str <> "//principal"
-                ' The first four fields end at the next ";" and the fifth is the rest of the line.
-                ' "Clock;>anim1;\Anim;C:\a.bin;True" gives "Clock", ">anim1", "\Anim", "C:\a.bin"
-                ' and "True".
-                pos = InStr(str, ";")
-                Desc = Mid(str, 1, pos - 1)
-                pos1 = InStr(pos + 1, str, ";")
-                CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
-                pos = InStr(pos1 + 1, str, ";")
-                CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
-                pos1 = InStr(pos + 1, str, ";")
-                CheminDossierPC = Mid(str, pos + 1, pos1 - pos - 1)
-                Coch = Mid(str, pos1 + 1)
+                ' Startup records run until the exact "//principal" line.
+                While str <> "//principal"
+                    ' The text ends at the ";" before the command's ">", and the command at the third
+                    ' ";" from the end, so a ";" typed in a text stays in its step. The last three
+                    ' fields end at the next ";" and the fifth is the rest of the line.
+                    ' "Clock;>anim1;\Anim;C:\a.bin;True" gives "Clock", ">anim1", "\Anim", "C:\a.bin"
+                    ' and "True".
+                    pos = InStr(str, ";>")
+                    Desc = Mid(str, 1, pos - 1)
+                    pos1 = InStrRev(str, ";", InStrRev(str, ";", InStrRev(str, ";") - 1) - 1)
+                    CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
+                    pos = InStr(pos1 + 1, str, ";")
+                    CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
+                    pos1 = InStr(pos + 1, str, ";")
+                    CheminDossierPC = Mid(str, pos + 1, pos1 - pos - 1)
+                    Coch = Mid(str, pos1 + 1)
 
-                NNode = New TreeNode(Desc)
-                ' Cree le data du TreeNode
-                VTagNoeud.CdeHorlodel = CdeHordel
-                VTagNoeud.CheminDossierSD = CheminDossierSD
-                NNode.Tag = VTagNoeud
-                NNode.ToolTipText = CheminDossierPC
-                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
-                ' The text converts to Boolean, so "True" or "False" as written by the save is
-                ' expected. Other text throws.
-                NNode.Checked = Coch
-                tvScript.Nodes(0).Nodes(0).Nodes.Add(NNode)     '0 = "Sc Start"
-                NNode = Nothing
+                    NNode = New TreeNode(Desc)
+                    ' Cree le data du TreeNode
+                    VTagNoeud.CdeHorlodel = CdeHordel
+                    VTagNoeud.CheminDossierSD = CheminDossierSD
+                    NNode.Tag = VTagNoeud
+                    NNode.ToolTipText = CheminDossierPC
+                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                    ' The text converts to Boolean, so "True" or "False" as written by the save is
+                    ' expected. Other text throws.
+                    NNode.Checked = Coch
+                    tvScript.Nodes(0).Nodes(0).Nodes.Add(NNode)     '0 = "Sc Start"
+                    NNode = Nothing
+
+                    str = sr.ReadLine
+                End While
 
                 str = sr.ReadLine
-            End While
 
-            str = sr.ReadLine
+                ' Main records run until ReadLine returns Nothing at end of file.
+                While Not IsNothing(str)
+                    pos = InStr(str, ";>")
+                    Desc = Mid(str, 1, pos - 1)
+                    pos1 = InStrRev(str, ";", InStrRev(str, ";", InStrRev(str, ";") - 1) - 1)
+                    CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
+                    pos = InStr(pos1 + 1, str, ";")
+                    CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
+                    pos1 = InStr(pos + 1, str, ";")
+                    CheminDossierPC = Mid(str, pos + 1, pos1 - pos - 1)
+                    Coch = Mid(str, pos1 + 1)
 
-            ' Main records run until ReadLine returns Nothing at end of file.
-            While Not IsNothing(str)
-                pos = InStr(str, ";")
-                Desc = Mid(str, 1, pos - 1)
-                pos1 = InStr(pos + 1, str, ";")
-                CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
-                pos = InStr(pos1 + 1, str, ";")
-                CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
-                pos1 = InStr(pos + 1, str, ";")
-                CheminDossierPC = Mid(str, pos + 1, pos1 - pos - 1)
-                Coch = Mid(str, pos1 + 1)
-
-                NNode = New TreeNode(Desc)
-                ' Cree le data du TreeNode
-                VTagNoeud.CdeHorlodel = CdeHordel
-                VTagNoeud.CheminDossierSD = CheminDossierSD
-                NNode.Tag = VTagNoeud
-                NNode.ToolTipText = CheminDossierPC
-                If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
-                NNode.Checked = Coch
-                tvScript.Nodes(0).Nodes(1).Nodes.Add(NNode)     '1 = "Sc Principal"
-                NNode = Nothing
-                str = sr.ReadLine
-            End While
-            ' Referme le StreamReader
-            sr.Close()
-            tvScript.ExpandAll()
-            ' After loading, the startup section is shown and selected.
-            AffichagePanel(tvScript.Nodes(0).Nodes(0))
-            tvScript.SelectedNode = tvScript.Nodes(0).Nodes(0)
-            ActiverBoutonExport()
+                    NNode = New TreeNode(Desc)
+                    ' Cree le data du TreeNode
+                    VTagNoeud.CdeHorlodel = CdeHordel
+                    VTagNoeud.CheminDossierSD = CheminDossierSD
+                    NNode.Tag = VTagNoeud
+                    NNode.ToolTipText = CheminDossierPC
+                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                    NNode.Checked = Coch
+                    tvScript.Nodes(0).Nodes(1).Nodes.Add(NNode)     '1 = "Sc Principal"
+                    NNode = Nothing
+                    str = sr.ReadLine
+                End While
+                ' Referme le StreamReader
+                sr.Close()
+                tvScript.ExpandAll()
+                ' After loading, the startup section is shown and selected.
+                AffichagePanel(tvScript.Nodes(0).Nodes(0))
+                tvScript.SelectedNode = tvScript.Nodes(0).Nodes(0)
+                ActiverBoutonExport()
+            Catch ex As Exception
+                ' A line that is not a step record stops the opening, and the file is released.
+                sr.Close()
+                MessageBox.Show(ex.ToString, "HORLODEL - Erreur script", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End If
     End Sub
     Public Sub ActiverBoutonExport()
@@ -319,6 +328,7 @@ Partial Public Class frmPrincipale
                 ' PNG counts 1.
                 DureeAnim = New System.Drawing.Imaging.FrameDimension(Image1.FrameDimensionsList(0))
                 Dim fc As Integer = Image1.GetFrameCount(DureeAnim)
+                Image1.Dispose()
                 Lines = New ListViewItem
                 ' The columns are name, full path, frame count, an empty column, and the extension
                 ' as its last 3 characters.

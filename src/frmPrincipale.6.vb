@@ -60,6 +60,7 @@ Partial Public Class frmPrincipale
                     dimension = New System.Drawing.Imaging.FrameDimension(imageObj.FrameDimensionsList(0))
                     ' Counts frames along the first dimension; a still image gives 1.
                     NbrFrames = imageObj.GetFrameCount(dimension)
+                    imageObj.Dispose()
 
                     ' récupére l'extension
                     format = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), IO.Path.DirectorySeparatorChar)), 3)
@@ -295,6 +296,7 @@ Partial Public Class frmPrincipale
             Cursor.Current = Cursors.Default
         Catch ex As Exception
             Directory.SetCurrentDirectory(Tempo)
+            Cursor.Current = Cursors.Default
 
             ' The last Test value is appended so the message shows the last step reached.
             MessageBox.Show(ex.Message + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + ex.ToString() + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Test, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -479,10 +481,13 @@ Partial Public Class frmPrincipale
     End Sub
 
     ''' <summary>
-    ''' The error image is shown first so it stays when no matching picture exists.
+    ''' The error image is shown first so it stays when no matching picture exists. The previous
+    ''' preview, and the error image when a picture replaces it, are released.
     ''' </summary>
     Public Sub ChargementPreview()
+        If Not Img Is Nothing Then Img.Dispose()
         Img = New Bitmap(My.Resources.ErrImgPreview)
+        Dim ImgErreur As Bitmap = Img
         pctbPreview.Image = Img
         pctbPreview.Visible = True
 
@@ -511,6 +516,7 @@ Partial Public Class frmPrincipale
             End If
 
             pctbPreview.Image = Img
+            If Not Img Is ImgErreur Then ImgErreur.Dispose()
         End If
     End Sub
 

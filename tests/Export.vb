@@ -59,6 +59,10 @@ Public Class Export
     Sub Un_script_se_sauvegarde_et_se_rouvre_a_l_identique()
         Remplir()
         Sur(Sub() Scripteur.Etapes(Principal)(3).Checked = False)
+        ' A ";" typed in a text stays inside its step.
+        ClicNoeud(Scripteur.Etapes(Principal)(0))
+        Sur(Sub() Principale().txtTexte1.Text = "Oui;non")
+        Cliquer(Function(f) f.btnValider)
         Dim script = Path.Combine(dossier, "demo.hds")
         Dim lire = Function() Sur(Function() Principale().tvScript.Nodes(0).Nodes.Cast(Of TreeNode)().SelectMany(Function(s) s.Nodes.Cast(Of TreeNode)().Select(Function(n) String.Join("|", s.Text, n.Text, Scripteur.Commande(n), CType(n.Tag, HORLODELSC.Globals.TagNoeud).CheminDossierSD, n.ToolTipText, n.Checked))).ToList())
         Dim avant = lire()
@@ -95,6 +99,19 @@ Public Class Export
         ' Quitter closes the window.
         Cliquer(Function(f) f.TSMIquitter)
         Assert.False(Sur(Function() Application.OpenForms.OfType(Of frmPrincipale)().Any()))
+    End Sub
+
+    <Fact>
+    Sub Un_script_ecrit_a_la_main_s_ouvre_sans_arreter_le_programme()
+        Dim script = Path.Combine(dossier, "main.hds")
+        ' A step lacking one of its keys shows that field empty.
+        File.WriteAllLines(script, {"//HORLODELSC V1.3", "//demarrage", "//principal", "Animation - a.bin;>Animation FileName=a.bin Speed=8;\Anim;;True"})
+        Assert.Empty(Cliquer(Function(f) f.TSMIOuvrirScript, Fichier(script)))
+        ClicNoeud(Scripteur.Etapes(Principal)(0))
+        Assert.Equal({"a.bin", "", "8"}, Sur(Function() {Principale().TxtFichier.Text, Principale().txtRepeat.Text, Principale().cmbVitesse.Text}))
+        ' A line that is not a step record is reported.
+        File.WriteAllLines(script, {"//HORLODELSC V1.3", "//demarrage", "Horloge"})
+        Assert.Equal({"HORLODEL - Erreur script"}, Cliquer(Function(f) f.TSMIOuvrirScript, Fichier(script), Ok))
     End Sub
 
     <Fact>

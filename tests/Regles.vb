@@ -55,8 +55,8 @@ Public Class Regles
     End Sub
 
     <Fact>
-    Sub SecondeEnHeure_donne_minutes_et_secondes()
-        Assert.Equal({"00:05", "02:05", "10:00", "02:02"}, {5, 125, 600, 7322}.Select(Function(s) HORLODELSC.Globals.SecondeEnHeure(s)))
+    Sub SecondeEnHeure_donne_minutes_et_secondes_et_les_heures_des_qu_il_y_en_a()
+        Assert.Equal({"00:05", "02:05", "10:00", "02:02:02"}, {5, 125, 600, 7322}.Select(Function(s) HORLODELSC.Globals.SecondeEnHeure(s)))
     End Sub
 
 End Class

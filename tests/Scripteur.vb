@@ -69,6 +69,12 @@ Public Class Scripteur
         Dim attendu = dossier & Path.DirectorySeparatorChar
         Assert.Equal({attendu, attendu, attendu, attendu}, {HORLODELSC.Globals.DerCheminAnim, HORLODELSC.Globals.DerCheminImage, HORLODELSC.Globals.DerCheminScroll, HORLODELSC.Globals.DerCheminFont})
 
+        ' A dialog closed with no file adds nothing.
+        For Each ajout In ajouts
+            Assert.Empty(Cliquer(ajout.Key))
+        Next
+        Assert.Equal(6, Etapes(Principal).Count)
+
         ' Not a .bin, or a name over 8 characters: refused with a message, nothing added.
         For Each refuse In {Creer("anim.txt"), Creer("neufcarac.bin")}
             Assert.Equal({"HORLODEL - Erreur fichier"}, Cliquer(Function(f) f.BtnAnim, Fichier(refuse), Ok))
