@@ -1,11 +1,4 @@
-Imports System.Xml.XPath
-Imports System.Xml
-Imports system.BitConverter
-Imports HORLODELSC.Panel
 Imports System.IO
-Imports System.Xml.Serialization
-Imports System.Runtime.Serialization.Formatters.Soap
-Imports System.Runtime.Serialization.Formatters.Binary
 
 Partial Public Class frmPrincipale
     Inherits System.Windows.Forms.Form

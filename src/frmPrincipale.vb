@@ -1,7 +1,7 @@
 Option Strict Off
 
 Imports System
-Imports System.drawing
+Imports System.Drawing
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmPrincipale
