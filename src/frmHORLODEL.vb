@@ -222,15 +222,15 @@ Public Class frmHORLODEL
     End Sub
 
 
-    Private Sub tvProjet_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragDrop
+    Private Sub tvScript_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragDrop
 
     End Sub
 
-    Private Sub tvProjet_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragEnter
+    Private Sub tvScript_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragEnter
 
     End Sub
 
-    Private Sub tvProjet_ItemDrag(sender As Object, e As System.Windows.Forms.ItemDragEventArgs) Handles tvScript.ItemDrag
+    Private Sub tvScript_ItemDrag(sender As Object, e As System.Windows.Forms.ItemDragEventArgs) Handles tvScript.ItemDrag
 
     End Sub
 
@@ -239,7 +239,7 @@ Public Class frmHORLODEL
     ''' Selecting the clicked node explicitly keeps Valider, the move buttons and the panel acting
     ''' on the same node.
     ''' </summary>
-    Private Sub tvProjet_NodeMouseClick(sender As Object, e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvScript.NodeMouseClick
+    Private Sub tvScript_NodeMouseClick(sender As Object, e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvScript.NodeMouseClick
         tvScript.SelectedNode = e.Node
         Me.AffichagePanel(e.Node)
         ActiverBoutonExport()
@@ -250,7 +250,7 @@ Public Class frmHORLODEL
         Dim Action As String
 
         ' All parameter controls are hidden first and each case shows only its own set. This is
-        ' what lets controls of different actions share the positions set in Form1_Load.
+        ' what lets controls of different actions share the positions set in frmHORLODEL_Load.
         For Each ctn In panParam.Controls
             ctn.Visible = False
         Next
@@ -313,7 +313,7 @@ Public Class frmHORLODEL
                 Me.txtHeight.Text = RecupInfos("height", Noeud.Tag)
                 Me.txtVitesse.Text = RecupInfos("speed", Noeud.Tag)
                 ' The tag's "1" or "0" selects the combo item through the ValueMember set in
-                ' Form1_Load.
+                ' frmHORLODEL_Load.
                 Me.cmbSensV.SelectedValue = RecupInfos("up", Noeud.Tag)
                 Me.txtCheminFichier.Text = Noeud.ToolTipText
 
@@ -428,7 +428,7 @@ Public Class frmHORLODEL
     End Function
     ''' <summary>
     ''' Input is valid when every visible, enabled TextBox except the txtTexte lines holds a number
-    ''' other than "0". TxtFichier is disabled and so is never checked. BtnOk_Click runs this check
+    ''' other than "0". TxtFichier is disabled and so is never checked. btnValider_Click runs this check
     ''' before calling CInt on the height and width fields.
     ''' </summary>
     Public Function okSaisie() As Boolean
@@ -450,7 +450,7 @@ Public Class frmHORLODEL
     ''' Rebuilds the selected node's tag from the panel in the same "&gt;Action key=value" form that
     ''' RecupInfos reads back.
     ''' </summary>
-    Private Sub BtnOk_Click(sender As System.Object, e As System.EventArgs) Handles btnValider.Click
+    Private Sub btnValider_Click(sender As System.Object, e As System.EventArgs) Handles btnValider.Click
         Dim Action As String
 
         If okSaisie() = False Then
@@ -551,7 +551,7 @@ Public Class frmHORLODEL
         tvScript.Focus()
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmHORLODEL_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Me.Text = Me.Text & " " & Versions.HORLODELVersion
         ' The designer spreads the parameter controls out, and here they are moved to shared
         ' spots. For example, cmbSensH and cmbSensV both sit at 94,73, and txtHeight and txtWidth
@@ -767,7 +767,7 @@ Public Class frmHORLODEL
     ''' True or False. The loader finds the tag by its ">" and the last two fields from the end, so
     ''' only the label and the tag may hold a ";".
     ''' </summary>
-    Private Sub TSMISaveProjet_Click(sender As System.Object, e As System.EventArgs) Handles TSMISaveScript.Click
+    Private Sub TSMISaveScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMISaveScript.Click
         Try
 
             Dim xSteg1 As String
@@ -813,7 +813,7 @@ Public Class frmHORLODEL
         End Try
 
     End Sub
-    Private Sub TSMIOuvrirProjet_Click(sender As System.Object, e As System.EventArgs) Handles TSMIOuvrirScript.Click
+    Private Sub TSMIOuvrirScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMIOuvrirScript.Click
         Dim oFile As StreamReader
         Dim Ligne As String
         Dim fqns As System.Windows.Forms.TreeNode
@@ -903,7 +903,7 @@ Public Class frmHORLODEL
     ''' <summary>
     ''' The new root has no "-" in its text, so a later save suggests ScritpHDEL.
     ''' </summary>
-    Private Sub TSMINouveauProjet_Click(sender As System.Object, e As System.EventArgs) Handles TSMINouveauScript.Click
+    Private Sub TSMINouveauScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMINouveauScript.Click
         tvScript.Nodes.Clear()
         Dim fqns As System.Windows.Forms.TreeNode
         fqns = New System.Windows.Forms.TreeNode("HORLODEL")
@@ -930,7 +930,7 @@ Public Class frmHORLODEL
 
     End Sub
 
-    Private Sub tvProjet_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs) Handles tvScript.AfterSelect
+    Private Sub tvScript_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs) Handles tvScript.AfterSelect
 
     End Sub
 

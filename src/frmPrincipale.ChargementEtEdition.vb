@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmPrincipale
     Inherits System.Windows.Forms.Form
 
-    Private Sub BtnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValider.Click
+    Private Sub btnValider_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValider.Click
         Dim ValCmd As String
         Dim infoNoeud As TagNoeud
 
@@ -182,7 +182,7 @@ Partial Public Class frmPrincipale
     ''' Copies the last-used folders back into the settings and saves them, so each folder chosen in
     ''' this session persists.
     ''' </summary>
-    Private Sub frmHORLODEL_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmPrincipale_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         With Globals.Settings.chemins
             .CheminConvFichier = DerCheminConvFichier
             .CheminConvSortie = DerCheminConvSortie
@@ -224,7 +224,7 @@ Partial Public Class frmPrincipale
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPrincipale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The version suffix is added to the designer title on every load.
         Me.Text = Me.Text & " V1.3"

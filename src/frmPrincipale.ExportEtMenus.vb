@@ -106,7 +106,7 @@ Partial Public Class frmPrincipale
 #End Region
 
 #Region "Menu sauvegarde"
-    Private Sub TSMISaveProjet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMISaveScript.Click
+    Private Sub TSMISaveScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMISaveScript.Click
         Dim nmf As String
         Dim ntvs As String
         Dim VMonkey As TreeNode
@@ -158,7 +158,7 @@ Partial Public Class frmPrincipale
 #End Region
 
 #Region "Menu ouvrir"
-    Private Sub TSMIOuvrirProjet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMIOuvrirScript.Click
+    Private Sub TSMIOuvrirScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMIOuvrirScript.Click
         ofdFichier.InitialDirectory = DerCheminScript
         ofdFichier.FileName = "ScritpHDEL"
         ofdFichier.Filter = "HDS files (*.hds)|*.hds"
@@ -285,7 +285,7 @@ Partial Public Class frmPrincipale
 #End Region
 
 #Region "Menu nouveau"
-    Private Sub TSMINouveauProjet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMINouveauScript.Click
+    Private Sub TSMINouveauScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMINouveauScript.Click
         Dim CtrlHorlodel As Control
         Dim FauxNoeud As TreeNode
         Dim VTagNoeud As New TagNoeud

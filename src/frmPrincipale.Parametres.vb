@@ -36,19 +36,19 @@ Partial Public Class frmPrincipale
 
     End Sub
 
-    Private Sub tvProjet_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragDrop
+    Private Sub tvScript_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragDrop
 
     End Sub
 
-    Private Sub tvProjet_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragEnter
+    Private Sub tvScript_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvScript.DragEnter
 
     End Sub
 
-    Private Sub tvProjet_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles tvScript.ItemDrag
+    Private Sub tvScript_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles tvScript.ItemDrag
 
     End Sub
 
-    Private Sub tvProjet_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvScript.NodeMouseClick
+    Private Sub tvScript_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvScript.NodeMouseClick
         'Valide le fait qu'on soit toujour sur le noeud actuellement survolé par la souris
         tvScript.SelectedNode = e.Node
         'Affiche la ligne de commande du noeud sélectionné
