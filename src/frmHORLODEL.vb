@@ -21,7 +21,7 @@ Public Class frmHORLODEL
     ''' the export copy and the missing-file check.
     ''' </summary>
     Private Sub BtnAnim_Click(sender As System.Object, e As System.EventArgs) Handles BtnAnim.Click
-        Dim fqns As System.Windows.Forms.TreeNode
+        Dim noeud As System.Windows.Forms.TreeNode
 
         With ofdFichier
             .InitialDirectory = "c:\"
@@ -43,13 +43,13 @@ Public Class frmHORLODEL
                 Exit Sub
             End If
 
-            fqns = New System.Windows.Forms.TreeNode("Animation")
+            noeud = New System.Windows.Forms.TreeNode("Animation")
             ' The defaults are one repeat and speed 8.
-            fqns.Tag = ">Animation FileName=" & Trim(ofdFichier.SafeFileName) & " Repeat=1 Speed=8"
-            fqns.ToolTipText = ofdFichier.FileName
-            fqns.Text = "Animation - " & Trim(ofdFichier.SafeFileName)
-            fqns.Checked = True
-            Me.tvScript.Nodes(0).Nodes.Add(fqns)
+            noeud.Tag = ">Animation FileName=" & Trim(ofdFichier.SafeFileName) & " Repeat=1 Speed=8"
+            noeud.ToolTipText = ofdFichier.FileName
+            noeud.Text = "Animation - " & Trim(ofdFichier.SafeFileName)
+            noeud.Checked = True
+            Me.tvScript.Nodes(0).Nodes.Add(noeud)
             AffichagePanel(tvScript.Nodes(0).LastNode)
             tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -60,11 +60,11 @@ Public Class frmHORLODEL
     End Sub
 
     Private Sub BtnTexte_Click(sender As System.Object, e As System.EventArgs) Handles BtnTexte.Click
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("Texte")
-        fqns.Tag = ">Write temps=5 L1= L2= L3= L4= "
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("Texte")
+        noeud.Tag = ">Write temps=5 L1= L2= L3= L4= "
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -72,11 +72,11 @@ Public Class frmHORLODEL
 
     End Sub
     Private Sub BtnHorloge_Click(sender As System.Object, e As System.EventArgs) Handles BtnHorloge.Click
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("Horloge")
-        fqns.Tag = ">Clock temps=20"
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("Horloge")
+        noeud.Tag = ">Clock temps=20"
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -84,11 +84,11 @@ Public Class frmHORLODEL
 
     End Sub
     Private Sub BtnTemp_Click(sender As System.Object, e As System.EventArgs) Handles BtnTemp.Click
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("Température")
-        fqns.Tag = ">Temperature temps=10"
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("Température")
+        noeud.Tag = ">Temperature temps=10"
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -96,11 +96,11 @@ Public Class frmHORLODEL
 
     End Sub
     Private Sub BtnPile_Click(sender As System.Object, e As System.EventArgs) Handles BtnPile.Click
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("Pile")
-        fqns.Tag = ">Backup temps=30"
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("Pile")
+        noeud.Tag = ">Backup temps=30"
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -108,7 +108,7 @@ Public Class frmHORLODEL
 
     End Sub
     Private Sub BtnScrollV_Click(sender As System.Object, e As System.EventArgs) Handles BtnScrollV.Click
-        Dim fqns As System.Windows.Forms.TreeNode
+        Dim noeud As System.Windows.Forms.TreeNode
         With ofdFichier
             .InitialDirectory = "c:\"
             .FileName = ""
@@ -129,13 +129,13 @@ Public Class frmHORLODEL
                 Exit Sub
             End If
 
-            fqns = New System.Windows.Forms.TreeNode("Scrolling Vertical")
+            noeud = New System.Windows.Forms.TreeNode("Scrolling Vertical")
             ' The defaults are height 0128, speed 18 and scrolling up.
-            fqns.Tag = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=18 Up=1"
-            fqns.ToolTipText = ofdFichier.FileName
-            fqns.Text = "Scrolling Vertical - " & Trim(ofdFichier.SafeFileName)
-            fqns.Checked = True
-            Me.tvScript.Nodes(0).Nodes.Add(fqns)
+            noeud.Tag = ">Vertical FileName=" & Trim(ofdFichier.SafeFileName) & " height=0128 Speed=18 Up=1"
+            noeud.ToolTipText = ofdFichier.FileName
+            noeud.Text = "Scrolling Vertical - " & Trim(ofdFichier.SafeFileName)
+            noeud.Checked = True
+            Me.tvScript.Nodes(0).Nodes.Add(noeud)
             AffichagePanel(tvScript.Nodes(0).LastNode)
             tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -144,7 +144,7 @@ Public Class frmHORLODEL
 
     End Sub
     Private Sub BtnScrollH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnScrollH.Click
-        Dim fqns As System.Windows.Forms.TreeNode
+        Dim noeud As System.Windows.Forms.TreeNode
         With ofdFichier
             .InitialDirectory = "c:\"
             .FileName = ""
@@ -164,13 +164,13 @@ Public Class frmHORLODEL
                 Exit Sub
             End If
 
-            fqns = New System.Windows.Forms.TreeNode("Scrolling Horizontal")
+            noeud = New System.Windows.Forms.TreeNode("Scrolling Horizontal")
             ' The defaults are width 0128, speed 18 and scrolling left.
-            fqns.Tag = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=18 Left=1"
-            fqns.ToolTipText = ofdFichier.FileName
-            fqns.Text = "Scrolling Horizontal - " & Trim(ofdFichier.SafeFileName)
-            fqns.Checked = True
-            Me.tvScript.Nodes(0).Nodes.Add(fqns)
+            noeud.Tag = ">Horizontal FileName=" & Trim(ofdFichier.SafeFileName) & " width=0128 Speed=18 Left=1"
+            noeud.ToolTipText = ofdFichier.FileName
+            noeud.Text = "Scrolling Horizontal - " & Trim(ofdFichier.SafeFileName)
+            noeud.Checked = True
+            Me.tvScript.Nodes(0).Nodes.Add(noeud)
             AffichagePanel(tvScript.Nodes(0).LastNode)
             tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -180,11 +180,11 @@ Public Class frmHORLODEL
     End Sub
 
     Private Sub BtnSetCoul_Click(sender As System.Object, e As System.EventArgs) Handles BtnSetCoul.Click
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("Couleur")
-        fqns.Tag = ">SetColor R=1 G=1 B=1"
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("Couleur")
+        noeud.Tag = ">SetColor R=1 G=1 B=1"
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -398,8 +398,6 @@ Public Class frmHORLODEL
     ''' = "AB ".
     ''' </summary>
     Public Function RecupInfosWrite(ByVal clef As String, ByVal LigneCommande As String) As String
-        Dim Position As Integer
-
         Dim TempDeb As Integer
         Dim TempFin As Integer
         Dim Info As String
@@ -629,10 +627,10 @@ Public Class frmHORLODEL
         If Not tvScript.SelectedNode Is Nothing Then
             If tvScript.SelectedNode.Level <> 0 Then
                 With tvScript.SelectedNode
-                    Dim fqns As TreeNode = .Clone
-                    .Parent.Nodes.Insert(.Index - 1, fqns)
+                    Dim noeud As TreeNode = .Clone
+                    .Parent.Nodes.Insert(.Index - 1, noeud)
                     .Remove()
-                    tvScript.SelectedNode = fqns
+                    tvScript.SelectedNode = noeud
                     tvScript.Focus()
                 End With
             End If
@@ -642,13 +640,13 @@ Public Class frmHORLODEL
         If Not tvScript.SelectedNode Is Nothing Then
             If tvScript.SelectedNode.Level <> 0 Then
                 With tvScript.SelectedNode
-                    Dim fqns As TreeNode = .Clone
+                    Dim noeud As TreeNode = .Clone
                     ' The clone is inserted before the original is removed, so Index + 2 is
                     ' needed. For a node at 1, the clone goes in at 3, and removing the original
                     ' leaves it at 2.
-                    .Parent.Nodes.Insert(.Index + 2, fqns)
+                    .Parent.Nodes.Insert(.Index + 2, noeud)
                     .Remove()
-                    tvScript.SelectedNode = fqns
+                    tvScript.SelectedNode = noeud
                     tvScript.Focus()
                 End With
             End If
@@ -770,22 +768,22 @@ Public Class frmHORLODEL
     Private Sub TSMISaveScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMISaveScript.Click
         Try
 
-            Dim xSteg1 As String
-            Dim xSteg2 As String
-            Dim xSteg3 As String
+            Dim TitreRacine As String
+            Dim NomScript As String
+            Dim NomFichier As String
 
-            xSteg1 = tvScript.Nodes(0).Text
+            TitreRacine = tvScript.Nodes(0).Text
             ' The suggested name is the root text after "-" ("HORLODEL - demo" gives "demo"), or
             ' ScritpHDEL when the root has no "-".
-            If InStr(xSteg1, "-") = 0 Then
-                xSteg2 = "ScritpHDEL"
+            If InStr(TitreRacine, "-") = 0 Then
+                NomScript = "ScritpHDEL"
             Else
-                xSteg2 = Mid(xSteg1, InStr(xSteg1, "-") + 1, Len(xSteg1) - InStr(xSteg1, "-"))
+                NomScript = Mid(TitreRacine, InStr(TitreRacine, "-") + 1, Len(TitreRacine) - InStr(TitreRacine, "-"))
             End If
 
             With SFDsaveScript
                 .InitialDirectory = "c:\"
-                .FileName = Trim(xSteg2)
+                .FileName = Trim(NomScript)
                 .Filter = "HDS files (*.hds)|*.hds"
                 .FilterIndex = 2
                 .RestoreDirectory = True
@@ -801,10 +799,10 @@ Public Class frmHORLODEL
                     Next
 
                     oFile.Close()
-                    xSteg3 = Microsoft.VisualBasic.Right(.FileName, Len(.FileName) - InStrRev(.FileName, "\"))
+                    NomFichier = Microsoft.VisualBasic.Right(.FileName, Len(.FileName) - InStrRev(.FileName, "\"))
                     ' The root is renamed "HORLODEL - " plus the file name without its 4-character
                     ' extension, so the next save suggests the same name.
-                    tvScript.Nodes(0).Text = "HORLODEL - " & Microsoft.VisualBasic.Left(xSteg3, Len(xSteg3) - 4)
+                    tvScript.Nodes(0).Text = "HORLODEL - " & Microsoft.VisualBasic.Left(NomFichier, Len(NomFichier) - 4)
                 End If
             End With
         Catch ex As Exception
@@ -816,7 +814,7 @@ Public Class frmHORLODEL
     Private Sub TSMIOuvrirScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMIOuvrirScript.Click
         Dim oFile As StreamReader
         Dim Ligne As String
-        Dim fqns As System.Windows.Forms.TreeNode
+        Dim noeud As System.Windows.Forms.TreeNode
         Dim VarTreeText As String
         Dim VarSeparator1 As Integer
         Dim VarSeparator2 As Integer
@@ -842,8 +840,8 @@ Public Class frmHORLODEL
 
             ' The current script is discarded, and the root is named after the opened file.
             tvScript.Nodes.Clear()
-            fqns = New System.Windows.Forms.TreeNode("HORLODEL - " & Microsoft.VisualBasic.Left(ofdFichier.SafeFileName, Len(ofdFichier.SafeFileName) - 4))
-            tvScript.Nodes.Add(fqns)
+            noeud = New System.Windows.Forms.TreeNode("HORLODEL - " & Microsoft.VisualBasic.Left(ofdFichier.SafeFileName, Len(ofdFichier.SafeFileName) - 4))
+            tvScript.Nodes.Add(noeud)
 
             Ligne = oFile.ReadLine
             Do While Not IsNothing(Ligne)
@@ -860,19 +858,19 @@ Public Class frmHORLODEL
 
                 VarCheck = Mid(Ligne, VarSeparator1 + 1)
 
-                fqns = New System.Windows.Forms.TreeNode(VarTreeText)
-                fqns.Tag = VarScript
-                fqns.ToolTipText = VarTip
+                noeud = New System.Windows.Forms.TreeNode(VarTreeText)
+                noeud.Tag = VarScript
+                noeud.ToolTipText = VarTip
                 ' Animation and vertical-scroll steps whose path no longer exists are drawn red,
                 ' and a checked red step disables export.
                 If (Not File.Exists(VarTip)) And (InStr(LCase(VarScript), LCase(">anim")) Or InStr(LCase(VarScript), LCase(">vert"))) Then
-                    fqns.ForeColor = Color.Red
+                    noeud.ForeColor = Color.Red
                 End If
                 ' VarCheck is the "True"/"False" text written by the save and is converted to
                 ' Boolean on assignment.
-                fqns.Checked = VarCheck
-                tvScript.Nodes(0).Nodes.Add(fqns)
-                fqns = Nothing
+                noeud.Checked = VarCheck
+                tvScript.Nodes(0).Nodes.Add(noeud)
+                noeud = Nothing
                 Ligne = oFile.ReadLine
             Loop
 
@@ -905,9 +903,9 @@ Public Class frmHORLODEL
     ''' </summary>
     Private Sub TSMINouveauScript_Click(sender As System.Object, e As System.EventArgs) Handles TSMINouveauScript.Click
         tvScript.Nodes.Clear()
-        Dim fqns As System.Windows.Forms.TreeNode
-        fqns = New System.Windows.Forms.TreeNode("HORLODEL")
-        tvScript.Nodes.Add(fqns)
+        Dim noeud As System.Windows.Forms.TreeNode
+        noeud = New System.Windows.Forms.TreeNode("HORLODEL")
+        tvScript.Nodes.Add(noeud)
 
         Dim ctn As Control
 
@@ -935,12 +933,12 @@ Public Class frmHORLODEL
     End Sub
 
     Private Sub BtnLuminosité_Click(sender As System.Object, e As System.EventArgs) Handles BtnLuminosité.Click
-        Dim fqns As System.Windows.Forms.TreeNode
+        Dim noeud As System.Windows.Forms.TreeNode
 
-        fqns = New System.Windows.Forms.TreeNode("Luminosité")
-        fqns.Tag = ">Brightness Lux=9"
-        fqns.Checked = True
-        Me.tvScript.Nodes(0).Nodes.Add(fqns)
+        noeud = New System.Windows.Forms.TreeNode("Luminosité")
+        noeud.Tag = ">Brightness Lux=9"
+        noeud.Checked = True
+        Me.tvScript.Nodes(0).Nodes.Add(noeud)
         AffichagePanel(tvScript.Nodes(0).LastNode)
         tvScript.SelectedNode = tvScript.Nodes(0).LastNode
 
@@ -1344,10 +1342,10 @@ Public Class frmHORLODEL
     ''' directory set, the tool starts in the current directory, which during conversion is Temp.
     ''' </summary>
     Public Sub AppelProgExt(ByVal exe As String, ByVal args As String)
-        Dim procfrhedit As New Diagnostics.Process()
+        Dim MyProcess As New Diagnostics.Process()
 
         'Indiquer le nom du processus
-        With procfrhedit.StartInfo
+        With MyProcess.StartInfo
             .FileName = exe
 
             'Préciser les arguments du processus
@@ -1363,11 +1361,11 @@ Public Class frmHORLODEL
 
         End With
         'lancer le logiciel 
-        procfrhedit.Start()
+        MyProcess.Start()
         ' Without this wait, the caller's next File.Copy could run before the tool has produced
         ' its output.
-        procfrhedit.WaitForExit()
-        procfrhedit.Close()
+        MyProcess.WaitForExit()
+        MyProcess.Close()
     End Sub
 
     Private Sub lvConverter_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles lvConverter.SelectedIndexChanged

@@ -23,8 +23,8 @@ Partial Public Class frmPrincipale
         Dim SFichiers() As String
         Dim ITemp As ListViewItem
         Dim NbrFrames As Integer
-        Dim NbrFiles As Integer
-        Dim NbrGIFs As Integer
+        Dim NbrPNGs As Integer
+        Dim NbrBINs As Integer
         Dim Format As String
         Dim Info As DirectoryInfo
         Dim dimension As System.Drawing.Imaging.FrameDimension
@@ -36,22 +36,22 @@ Partial Public Class frmPrincipale
         For i = 0 To SFichiers.Length - 1
             ' Compares the last four characters lowercased, so "Logo.PNG" passes but ".jpeg" files
             ' do not.
-            Extension = LCase(Microsoft.VisualBasic.Right(SFichiers(i).ToString, 4))   ' "4" = 4 lettres
+            Extension = LCase(Microsoft.VisualBasic.Right(SFichiers(i), 4))   ' "4" = 4 lettres
             ' A folder is accepted only when its attributes equal Directory exactly. With any
             ' extra attribute both tests are false and the entry is ignored.
-            If Extension = ".png" Or Extension = ".jpg" Or Extension = ".bmp" Or Extension = ".gif" Or IO.File.GetAttributes(SFichiers(i).ToString) = FileAttributes.Directory Then
-                If IO.File.GetAttributes(SFichiers(i).ToString) = FileAttributes.Directory Then
-                    Info = New DirectoryInfo(SFichiers(i).ToString)
-                    NbrGIFs = Info.GetFiles("*.bin").Length
-                    NbrFiles = Info.GetFiles("*.png").Length
+            If Extension = ".png" Or Extension = ".jpg" Or Extension = ".bmp" Or Extension = ".gif" Or IO.File.GetAttributes(SFichiers(i)) = FileAttributes.Directory Then
+                If IO.File.GetAttributes(SFichiers(i)) = FileAttributes.Directory Then
+                    Info = New DirectoryInfo(SFichiers(i))
+                    NbrBINs = Info.GetFiles("*.bin").Length
+                    NbrPNGs = Info.GetFiles("*.png").Length
                     ' A folder is treated as a font when it holds more .bin than .png files. On a
                     ' tie, including an empty folder, it is treated as png frames.
-                    If NbrGIFs > NbrFiles Then
-                        NbrFrames = NbrGIFs
+                    If NbrBINs > NbrPNGs Then
+                        NbrFrames = NbrBINs
                         Format = "bin"
                     Else
-                        NbrFrames = NbrFiles
-                        format = "png"
+                        NbrFrames = NbrPNGs
+                        Format = "png"
                     End If
 
                 Else
@@ -63,7 +63,7 @@ Partial Public Class frmPrincipale
                     imageObj.Dispose()
 
                     ' récupére l'extension
-                    format = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), IO.Path.DirectorySeparatorChar)), 3)
+                    Format = Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Right(SFichiers(i), Microsoft.VisualBasic.Len(SFichiers(i)) - Microsoft.VisualBasic.InStrRev(SFichiers(i), IO.Path.DirectorySeparatorChar)), 3)
                 End If
 
 
@@ -74,8 +74,8 @@ Partial Public Class frmPrincipale
                 ITemp.SubItems.Add(SFichiers(i))
                 ITemp.SubItems.Add(NbrFrames)
                 ITemp.SubItems.Add("")
-                ITemp.SubItems.Add(format)
-                lvConverter.Items.Add(itemp)
+                ITemp.SubItems.Add(Format)
+                lvConverter.Items.Add(ITemp)
             End If
 
 
@@ -96,7 +96,7 @@ Partial Public Class frmPrincipale
         ' risky step it holds a numbered step text so the error box shows where the failure
         ' happened.
         Dim Test As String
-        Dim Tempo As Object = Environment.CurrentDirectory
+        Dim CheminDepart As String = Environment.CurrentDirectory
 
 
         Try
@@ -112,7 +112,7 @@ Partial Public Class frmPrincipale
             Cursor.Current = Cursors.WaitCursor
 
             ' Temp is wiped, recreated and made the current directory, so from here every
-            ' Environment.CurrentDirectory means Tools\Temp. Tempo keeps the starting folder to
+            ' Environment.CurrentDirectory means Tools\Temp. CheminDepart keeps the starting folder to
             ' find the converters and to be restored at the end, or in the Catch after an error.
             If Directory.Exists(Environment.CurrentDirectory + "\Tools\Temp") Then Directory.Delete(Environment.CurrentDirectory + "\Tools\Temp", True)
             Directory.CreateDirectory(Environment.CurrentDirectory + "\Tools\Temp")
@@ -127,7 +127,7 @@ Partial Public Class frmPrincipale
                         ' current directory), and those png files are converted next.
                         If CInt(lvConverter.Items.Item(i).SubItems.Item(2).Text) > 1 Then  '******* le nombre de frames est > 1 -> ANIMATION
                             lvConverter.Items.Item(i).SubItems.Item(3).Text = "Décomposition du gif"
-                            AppelProgExt(Tempo & "\Tools\i_view32.exe", _
+                            AppelProgExt(CheminDepart & "\Tools\i_view32.exe", _
                              """" & lvConverter.Items.Item(i).SubItems.Item(1).Text & """" & " /extract=(""" & Environment.CurrentDirectory & """,png) /cmdexit")
 
                             Test = "png"
@@ -177,7 +177,7 @@ Partial Public Class frmPrincipale
                             ' For each frame the converter is expected to leave
                             ' "<name>_RGB332\<name>.raw" and ".rawh". The two copies below depend
                             ' on that layout.
-                            AppelProgExt(Tempo & "\Tools\img_cvt.exe", " -i " & """" & foundFile.FullName & """" & " -f 4")
+                            AppelProgExt(CheminDepart & "\Tools\img_cvt.exe", " -i " & """" & foundFile.FullName & """" & " -f 4")
 
                             ' Drops the four-character extension: "frame001.png" gives "frame001".
                             Dim MonNomBMP As String = Microsoft.VisualBasic.Left(foundFile.Name, Microsoft.VisualBasic.Len(foundFile.Name) - 4)
@@ -216,7 +216,7 @@ Partial Public Class frmPrincipale
 
                                                     ' The .rawh data goes into the .txt and the .raw
                                                     ' data into the .bin, each appended in sorted order.
-                                                    If InStr(foundFile.ToString, "rawh") Then
+                                                    If InStr(foundFile, "rawh") Then
                                                         wRGBH.Write(rTemp.ReadBytes(CInt(fsTemp.Length)))
                                                     Else
                                                         wRGB.Write(rTemp.ReadBytes(CInt(fsTemp.Length)))
@@ -226,7 +226,7 @@ Partial Public Class frmPrincipale
                                             End Using
                                             ' Each part is removed once appended, leaving only the
                                             ' two outputs in Temp.
-                                            System.IO.File.Delete(foundFile.ToString)
+                                            System.IO.File.Delete(foundFile)
                                         Next
                                     End Using
                                 End Using
@@ -287,7 +287,7 @@ Partial Public Class frmPrincipale
 
             ' The current directory is restored before Temp is deleted, since Windows will not
             ' remove the working folder and the path below is built from the restored folder.
-            Directory.SetCurrentDirectory(Tempo)
+            Directory.SetCurrentDirectory(CheminDepart)
 
 
             ' Supprime le dossier Temp
@@ -295,7 +295,7 @@ Partial Public Class frmPrincipale
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
-            Directory.SetCurrentDirectory(Tempo)
+            Directory.SetCurrentDirectory(CheminDepart)
             Cursor.Current = Cursors.Default
 
             ' The last Test value is appended so the message shows the last step reached.
@@ -415,7 +415,7 @@ Partial Public Class frmPrincipale
         Dim MonNoeud As TreeNode
 
         ofdFichier.InitialDirectory = DerCheminFont
-        OfdFichier.FileName = ""
+        ofdFichier.FileName = ""
         ofdFichier.Filter = "BIN files (*.bin)|*.bin"
         ofdFichier.FilterIndex = 2
         ofdFichier.RestoreDirectory = True

@@ -6,8 +6,8 @@ Partial Public Class frmPrincipale
 #Region "Transfert Module/appli"
     Private Sub BtnTransfert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnTransfert.Click
 
-        Dim VMonkey As TreeNode
-        Dim Vstrem As StreamWriter
+        Dim Noeud As TreeNode
+        Dim Vstrm As StreamWriter
         Dim I As Integer
 
         Try
@@ -28,30 +28,30 @@ Partial Public Class frmPrincipale
                 If Not Directory.Exists(fbdTransfert.SelectedPath & "\Scroll") Then Directory.CreateDirectory(fbdTransfert.SelectedPath & "\Scroll")   'Normalement pas utile
 
                 'Sauvegarde les fichiers pour preindex et index
-                Vstrem = New StreamWriter(fbdTransfert.SelectedPath & "\preindex.txt", False)
+                Vstrm = New StreamWriter(fbdTransfert.SelectedPath & "\preindex.txt", False)
                 For I = 0 To UBound(Globals.InfoEnTete)
-                    Vstrem.WriteLine(Globals.InfoEnTete(I))
+                    Vstrm.WriteLine(Globals.InfoEnTete(I))
                 Next
 
                 ' preindex.txt holds the header lines, then the command of each checked startup
                 ' entry in tree order, then "#". Unchecked entries are left out.
-                For Each VMonkey In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
-                    If VMonkey.Checked = True Then Vstrem.WriteLine(VMonkey.Tag.CdeHorlodel)
+                For Each Noeud In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
+                    If Noeud.Checked = True Then Vstrm.WriteLine(Noeud.Tag.CdeHorlodel)
                 Next
                 ' "#" closes the list of commands.
-                Vstrem.WriteLine("#")
-                Vstrem.Close()
+                Vstrm.WriteLine("#")
+                Vstrm.Close()
 
-                Vstrem = New StreamWriter(fbdTransfert.SelectedPath & "\index.txt", False)
+                Vstrm = New StreamWriter(fbdTransfert.SelectedPath & "\index.txt", False)
                 For I = 0 To UBound(Globals.InfoEnTete)
-                    Vstrem.WriteLine(Globals.InfoEnTete(I))
+                    Vstrm.WriteLine(Globals.InfoEnTete(I))
                 Next
                 ' index.txt uses the same layout as preindex.txt, built from the main section.
-                For Each VMonkey In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
-                    If VMonkey.Checked = True Then Vstrem.WriteLine(VMonkey.Tag.CdeHorlodel)
+                For Each Noeud In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
+                    If Noeud.Checked = True Then Vstrm.WriteLine(Noeud.Tag.CdeHorlodel)
                 Next
-                Vstrem.WriteLine("#")
-                Vstrem.Close()
+                Vstrm.WriteLine("#")
+                Vstrm.Close()
 
                 TSPGtransfert.Minimum = 1
                 ' Maximum counts every entry of both sections, checked or not, but Increment runs
@@ -59,28 +59,28 @@ Partial Public Class frmPrincipale
                 ' of 8.
                 TSPGtransfert.Maximum = tvScript.Nodes(0).Nodes(0).Nodes.Count + tvScript.Nodes(0).Nodes(1).Nodes.Count   ' "Script Start" et "script programme"
 
-                For Each VMonkey In tvScript.Nodes(0).Nodes(0).Nodes   ' Script Start
-                    If VMonkey.Checked = True Then
+                For Each Noeud In tvScript.Nodes(0).Nodes(0).Nodes   ' Script Start
+                    If Noeud.Checked = True Then
                         TSPGtransfert.Increment(1)
                         ' The status text shows the part after the last separator. With no
                         ' separator, InStrRev returns 0 and the whole path is shown.
-                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
+                        TSSLtransfert.Text = "Transfert : " & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
                         System.Windows.Forms.Application.DoEvents()
                         ' The file is copied only when the PC file exists and the SD folder is not
                         ' blank, and an existing copy is overwritten. The SD folder is appended as
                         ' is, so it must start with a backslash: "E:\SD" & "\Anim" & "\" & "a.bin"
                         ' gives "E:\SD\Anim\a.bin".
-                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
+                        If System.IO.File.Exists(Noeud.ToolTipText) And Trim(Noeud.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(Noeud.ToolTipText, fbdTransfert.SelectedPath & Noeud.Tag.CheminDossierSD & "\" & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 Next
 
-                For Each VMonkey In tvScript.Nodes(0).Nodes(1).Nodes   ' Script Programme
-                    If VMonkey.Checked = True Then
+                For Each Noeud In tvScript.Nodes(0).Nodes(1).Nodes   ' Script Programme
+                    If Noeud.Checked = True Then
                         TSPGtransfert.Increment(1)
-                        TSSLtransfert.Text = "Transfert : " & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
+                        TSSLtransfert.Text = "Transfert : " & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, IO.Path.DirectorySeparatorChar) + 1)
                         System.Windows.Forms.Application.DoEvents()
-                        If System.IO.File.Exists(VMonkey.ToolTipText) And Trim(VMonkey.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(VMonkey.ToolTipText, fbdTransfert.SelectedPath & VMonkey.Tag.CheminDossierSD & "\" & Mid(VMonkey.ToolTipText, InStrRev(VMonkey.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
+                        If System.IO.File.Exists(Noeud.ToolTipText) And Trim(Noeud.Tag.CheminDossierSD) <> "" Then FileIO.FileSystem.CopyFile(Noeud.ToolTipText, fbdTransfert.SelectedPath & Noeud.Tag.CheminDossierSD & "\" & Mid(Noeud.ToolTipText, InStrRev(Noeud.ToolTipText, IO.Path.DirectorySeparatorChar) + 1), True)
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 Next
@@ -107,22 +107,22 @@ Partial Public Class frmPrincipale
 
 #Region "Menu sauvegarde"
     Private Sub TSMISaveScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMISaveScript.Click
-        Dim nmf As String
-        Dim ntvs As String
-        Dim VMonkey As TreeNode
+        Dim NomScript As String
+        Dim TitreRacine As String
+        Dim Noeud As TreeNode
         Dim Vstrm As StreamWriter
         Dim filename As String
         Try
-            ntvs = tvScript.Nodes(0).Text
+            TitreRacine = tvScript.Nodes(0).Text
             ' The default file name is the text after the first "-" in the root title, trimmed:
             ' "HORLODEL - Demo" gives "Demo". The fixed name is used when the title has no "-".
-            If InStr(ntvs, "-") = 0 Then
-                nmf = "ScritpHDEL"
+            If InStr(TitreRacine, "-") = 0 Then
+                NomScript = "ScritpHDEL"
             Else
-                nmf = Mid(ntvs, InStr(ntvs, "-") + 1, Len(ntvs) - InStr(ntvs, "-"))
+                NomScript = Mid(TitreRacine, InStr(TitreRacine, "-") + 1, Len(TitreRacine) - InStr(TitreRacine, "-"))
             End If
             SFDsaveScript.InitialDirectory = DerCheminScript
-            SFDsaveScript.FileName = Trim(nmf)
+            SFDsaveScript.FileName = Trim(NomScript)
             SFDsaveScript.Filter = "HDS files (*.hds)|*.hds"
             SFDsaveScript.FilterIndex = 2
             SFDsaveScript.RestoreDirectory = True
@@ -133,16 +133,16 @@ Partial Public Class frmPrincipale
                 Vstrm.WriteLine("//HORLODELSC V1.3")
                 Vstrm.WriteLine("//demarrage")
                 'sauvegarde des noeuds "start"
-                For Each VMonkey In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
+                For Each Noeud In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
                     ' Each record is text;command;SD folder;PC path;checked (True/False). The
                     ' opener finds the command by its ">" and the last three fields from the end,
                     ' so only the text and the command may contain a ";".
-                    Vstrm.WriteLine(VMonkey.Text & ";" & VMonkey.Tag.CdeHorlodel & ";" & VMonkey.Tag.CheminDossierSD & ";" & VMonkey.ToolTipText & ";" & VMonkey.Checked)
+                    Vstrm.WriteLine(Noeud.Text & ";" & Noeud.Tag.CdeHorlodel & ";" & Noeud.Tag.CheminDossierSD & ";" & Noeud.ToolTipText & ";" & Noeud.Checked)
                 Next
                 'sauvegarde des noeuds "Programme"
                 Vstrm.WriteLine("//principal")
-                For Each VMonkey In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
-                    Vstrm.WriteLine(VMonkey.Text & ";" & VMonkey.Tag.CdeHorlodel & ";" & VMonkey.Tag.CheminDossierSD & ";" & VMonkey.ToolTipText & ";" & VMonkey.Checked)
+                For Each Noeud In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
+                    Vstrm.WriteLine(Noeud.Text & ";" & Noeud.Tag.CdeHorlodel & ";" & Noeud.Tag.CheminDossierSD & ";" & Noeud.ToolTipText & ";" & Noeud.Checked)
                 Next
                 Vstrm.Close()
                 ' The name after the last separator loses its last 4 characters (".hds") for the
@@ -182,7 +182,6 @@ Partial Public Class frmPrincipale
                 Dim pos As Integer
                 Dim pos1 As Integer
                 Dim Desc As String
-                Dim CdeHordel As String
                 Dim CdeHorlodel As String
                 Dim CheminDossierSD As String
                 Dim CheminDossierPC As String
@@ -207,7 +206,7 @@ Partial Public Class frmPrincipale
                     pos = InStr(str, ";>")
                     Desc = Mid(str, 1, pos - 1)
                     pos1 = InStrRev(str, ";", InStrRev(str, ";", InStrRev(str, ";") - 1) - 1)
-                    CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
+                    CdeHorlodel = Mid(str, pos + 1, pos1 - pos - 1)
                     pos = InStr(pos1 + 1, str, ";")
                     CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
                     pos1 = InStr(pos + 1, str, ";")
@@ -216,11 +215,11 @@ Partial Public Class frmPrincipale
 
                     NNode = New TreeNode(Desc)
                     ' Cree le data du TreeNode
-                    VTagNoeud.CdeHorlodel = CdeHordel
+                    VTagNoeud.CdeHorlodel = CdeHorlodel
                     VTagNoeud.CheminDossierSD = CheminDossierSD
                     NNode.Tag = VTagNoeud
                     NNode.ToolTipText = CheminDossierPC
-                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHorlodel), LCase(">anim")) Or InStr(LCase(CdeHorlodel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
                     ' The text converts to Boolean, so "True" or "False" as written by the save is
                     ' expected. Other text throws.
                     NNode.Checked = Coch
@@ -237,7 +236,7 @@ Partial Public Class frmPrincipale
                     pos = InStr(str, ";>")
                     Desc = Mid(str, 1, pos - 1)
                     pos1 = InStrRev(str, ";", InStrRev(str, ";", InStrRev(str, ";") - 1) - 1)
-                    CdeHordel = Mid(str, pos + 1, pos1 - pos - 1)
+                    CdeHorlodel = Mid(str, pos + 1, pos1 - pos - 1)
                     pos = InStr(pos1 + 1, str, ";")
                     CheminDossierSD = Mid(str, pos1 + 1, pos - pos1 - 1)
                     pos1 = InStr(pos + 1, str, ";")
@@ -246,11 +245,11 @@ Partial Public Class frmPrincipale
 
                     NNode = New TreeNode(Desc)
                     ' Cree le data du TreeNode
-                    VTagNoeud.CdeHorlodel = CdeHordel
+                    VTagNoeud.CdeHorlodel = CdeHorlodel
                     VTagNoeud.CheminDossierSD = CheminDossierSD
                     NNode.Tag = VTagNoeud
                     NNode.ToolTipText = CheminDossierPC
-                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHordel), LCase(">anim")) Or InStr(LCase(CdeHordel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
+                    If Not File.Exists(CheminDossierPC) And (InStr(LCase(CdeHorlodel), LCase(">anim")) Or InStr(LCase(CdeHorlodel), LCase(">vert"))) Then NNode.ForeColor = Drawing.Color.Red
                     NNode.Checked = Coch
                     tvScript.Nodes(0).Nodes(1).Nodes.Add(NNode)     '1 = "Sc Principal"
                     NNode = Nothing
@@ -271,11 +270,11 @@ Partial Public Class frmPrincipale
         End If
     End Sub
     Public Sub ActiverBoutonExport()
-        Dim MonKeyTV As TreeNode
+        Dim Noeud As TreeNode
         Dim AuMoinsUnFC As Boolean = False
         For Each Section As TreeNode In tvScript.Nodes(0).Nodes
-            For Each MonKeyTV In Section.Nodes
-                If MonKeyTV.ForeColor = Drawing.Color.Red And MonKeyTV.Checked Then AuMoinsUnFC = True
+            For Each Noeud In Section.Nodes
+                If Noeud.ForeColor = Drawing.Color.Red And Noeud.Checked Then AuMoinsUnFC = True
             Next
         Next
         ' Export is disabled when any checked step drawn in red is found in either section.
@@ -287,15 +286,10 @@ Partial Public Class frmPrincipale
 #Region "Menu nouveau"
     Private Sub TSMINouveauScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMINouveauScript.Click
         Dim CtrlHorlodel As Control
-        Dim FauxNoeud As TreeNode
-        Dim VTagNoeud As New TagNoeud
 
         ' Clearing the tree and rebuilding the base nodes with an empty title suffix gives a blank
         ' script. Every parameter control is then hidden.
         tvScript.Nodes.Clear()
-        ' Cree le data du TreeNode
-        VTagNoeud.CdeHorlodel = ""
-        VTagNoeud.CheminDossierSD = ""
         CreaNoeudsBase("")
 
         For Each CtrlHorlodel In panParam.Controls

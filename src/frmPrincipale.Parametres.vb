@@ -191,14 +191,14 @@ Partial Public Class frmPrincipale
         ' A key missing from the line gives an empty value.
         If PosClef = 0 Then Return ""
         'Cherche la position du premier espace après la clef
-        Dim debValeur As Integer = InStr(PosClef, LigneCommande, " ")
+        Dim finValeur As Integer = InStr(PosClef, LigneCommande, " ")
         'Récupère la valeur de la clef
-        If Not debValeur = Nothing Then
+        If Not finValeur = Nothing Then
             ' The value starts one character past the end of the key, skipping the separator, and
             ' ends before the next space. For example, in ">Clock temps=30 x" the key is at 8 and
             ' the value starts at 8+5+1=14. The next space is at 16, so the length is 2 and the
             ' value is "30".
-            Return Mid(LigneCommande, Len(clef) + 1 + PosClef, (debValeur - (Len(clef) + 1 + PosClef)))
+            Return Mid(LigneCommande, Len(clef) + 1 + PosClef, (finValeur - (Len(clef) + 1 + PosClef)))
         Else
             ' The last value runs to the end of the line.
             Return Mid(LigneCommande, Len(clef) + 1 + PosClef)
