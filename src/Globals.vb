@@ -226,23 +226,23 @@ Module Globals
                            " "}
 
     ''' <summary>
-    ''' Chr(13) ends each line, and two in a row leave a blank line.
+    ''' vbCr ends each line, and two in a row leave a blank line.
     ''' </summary>
-    Public TexteInfoConvertisseur As String = "Peut être utilisés :" & Chr(13) & _
-        Chr(13) & _
-        "1 - Un gif animé" & Chr(13) & _
-        Chr(13) & _
-        "2 - Une image fixe pour les scrollings" & Chr(13) & _
-        "    Formats accéptés : JPG,BMP,PNG,GIF" & Chr(13) & _
-        Chr(13) & _
-        "3 - Un dossier avec l'animation déjà décomposée en images." & Chr(13) & _
-        "    Les images doivent être en PNG et respecter un certain nommage." & Chr(13) & _
-        "    La fin du nom doit comporter un tiret bas (""_"") et posséder sa " & Chr(13) & _
-        "    numérotation dans la série." & Chr(13) & _
-        "    Exemple:  Sonic_001.png, Sonic_002.png, Sonic_003.png ..." & Chr(13) & _
-        Chr(13) & _
-        "4 - Un dossier contenant des fichiers ""BIN"" lisibles par HORLODEL" & Chr(13) & _
-        "       Le nommage doit respecter la consigne du point 3 : " & Chr(13) & _
+    Public TexteInfoConvertisseur As String = "Peut être utilisés :" & vbCr & _
+        vbCr & _
+        "1 - Un gif animé" & vbCr & _
+        vbCr & _
+        "2 - Une image fixe pour les scrollings" & vbCr & _
+        "    Formats accéptés : JPG,BMP,PNG,GIF" & vbCr & _
+        vbCr & _
+        "3 - Un dossier avec l'animation déjà décomposée en images." & vbCr & _
+        "    Les images doivent être en PNG et respecter un certain nommage." & vbCr & _
+        "    La fin du nom doit comporter un tiret bas (""_"") et posséder sa " & vbCr & _
+        "    numérotation dans la série." & vbCr & _
+        "    Exemple:  Sonic_001.png, Sonic_002.png, Sonic_003.png ..." & vbCr & _
+        vbCr & _
+        "4 - Un dossier contenant des fichiers ""BIN"" lisibles par HORLODEL" & vbCr & _
+        "       Le nommage doit respecter la consigne du point 3 : " & vbCr & _
         "       Mario_001.bin, Mario_002.bin,Mario_003.bin ..."
 
     'Pour mémoriser le dernier chemin utilisé :

@@ -299,7 +299,7 @@ Partial Public Class frmPrincipale
             Cursor.Current = Cursors.Default
 
             ' The last Test value is appended so the message shows the last step reached.
-            MessageBox.Show(ex.Message + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + ex.ToString() + Microsoft.VisualBasic.Chr(13) + "*****************************************************" + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Microsoft.VisualBasic.Chr(13) + Test, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message + vbCr + "*****************************************************" + vbCr + ex.ToString() + vbCr + "*****************************************************" + vbCr + vbCr + vbCr + Test, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
