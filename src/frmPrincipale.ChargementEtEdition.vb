@@ -227,7 +227,7 @@ Partial Public Class frmPrincipale
     Private Sub frmPrincipale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The version suffix is added to the designer title on every load.
-        Me.Text = Me.Text & " V1.3"
+        Me.Text = Me.Text & " " & Versions.HORLODELVersion
         LblTemps.Location = New Point(19, 48)
         txtTemps.Location = New Point(94, 46)
         lblTradSecondes.Location = New Point(150, 49)

@@ -130,8 +130,8 @@ Partial Public Class frmPrincipale
                 DerCheminScript = Microsoft.VisualBasic.Left(SFDsaveScript.FileName, InStrRev(SFDsaveScript.FileName, IO.Path.DirectorySeparatorChar))
                 Vstrm = New StreamWriter(SFDsaveScript.FileName, False)
                 ' Ecriture de l'entete CSV
-                Vstrm.WriteLine("//HORLODELSC V1.3")
-                Vstrm.WriteLine("//demarrage")
+                Vstrm.WriteLine(BaliseVersionHORLODELSC)
+                Vstrm.WriteLine(BaliseDemarrage)
                 'sauvegarde des noeuds "start"
                 For Each Noeud In tvScript.Nodes(0).Nodes(0).Nodes   ' 0 : "Script Start"
                     ' Each record is text;command;SD folder;PC path;checked (True/False). The
@@ -140,7 +140,7 @@ Partial Public Class frmPrincipale
                     Vstrm.WriteLine(Noeud.Text & ";" & Noeud.Tag.CdeHorlodel & ";" & Noeud.Tag.CheminDossierSD & ";" & Noeud.ToolTipText & ";" & Noeud.Checked)
                 Next
                 'sauvegarde des noeuds "Programme"
-                Vstrm.WriteLine("//principal")
+                Vstrm.WriteLine(BalisePrincipal)
                 For Each Noeud In tvScript.Nodes(0).Nodes(1).Nodes   ' 1 : "Script Programme"
                     Vstrm.WriteLine(Noeud.Text & ";" & Noeud.Tag.CdeHorlodel & ";" & Noeud.Tag.CheminDossierSD & ";" & Noeud.ToolTipText & ";" & Noeud.Checked)
                 Next
@@ -197,7 +197,7 @@ Partial Public Class frmPrincipale
                 str = sr.ReadLine   'premiere ligne de fichier
 
                 ' Startup records run until the exact "//principal" line.
-                While str <> "//principal"
+                While str <> BalisePrincipal
                     ' The text ends at the ";" before the command's ">", and the command at the third
                     ' ";" from the end, so a ";" typed in a text stays in its step. The last three
                     ' fields end at the next ";" and the fifth is the rest of the line.
