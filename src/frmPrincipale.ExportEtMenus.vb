@@ -255,17 +255,17 @@ Partial Public Class frmPrincipale
                     NNode = Nothing
                     str = sr.ReadLine
                 End While
-                ' Referme le StreamReader
-                sr.Close()
                 tvScript.ExpandAll()
                 ' After loading, the startup section is shown and selected.
                 AffichagePanel(tvScript.Nodes(0).Nodes(0))
                 tvScript.SelectedNode = tvScript.Nodes(0).Nodes(0)
                 ActiverBoutonExport()
             Catch ex As Exception
-                ' A line that is not a step record stops the opening, and the file is released.
-                sr.Close()
+                ' A line that is not a step record stops the opening.
                 MessageBox.Show(ex.ToString, "HORLODEL - Erreur script", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                ' Referme le StreamReader
+                sr.Close()
             End Try
         End If
     End Sub
